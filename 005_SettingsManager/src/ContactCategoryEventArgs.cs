@@ -1,0 +1,24 @@
+using System;
+
+namespace SettingsManager
+{
+public class ContactCategoryEventArgs : EventArgs
+{
+  /// <summary>
+  /// Starts empty rather than null, matching the ContactCategory default.
+  /// </summary>
+  private string _value = "";
+
+  public string Value
+  {
+    get
+    {
+      return this._value;
+    }
+    set
+    {
+      this._value = value;
+    }
+  }
+}
+}

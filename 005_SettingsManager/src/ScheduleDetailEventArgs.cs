@@ -1,0 +1,24 @@
+using System;
+
+namespace SettingsManager
+{
+/// <summary>
+/// Carries the integer form of a SyncDetail value for the schedule.
+/// </summary>
+public class ScheduleDetailEventArgs : EventArgs
+{
+  private int _value;
+
+  public int Value
+  {
+    get
+    {
+      return this._value;
+    }
+    set
+    {
+      this._value = value;
+    }
+  }
+}
+}

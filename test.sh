@@ -1,0 +1,12 @@
+#!/usr/bin/env bash
+# Builds every part and runs every test project under Mono, against the SQL Server stand-in.
+set -uo pipefail
+cd "$(dirname "$0")"
+. ./env.sh
+dotnet build All.sln -nologo -v q || exit 1
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+mono "$runner" */tests/bin/Debug/net48/*.Tests.dll -parallel none | tee out/tests.log
+status=${PIPESTATUS[0]}
+awk '/Total: [0-9]+, Errors/ && !/GRAND/ { gsub(/,/, ""); t += $3; e += $5; f += $7; s += $9 }
+     END { printf "%d passed, %d failed, %d skipped\n", t - e - f - s, e + f, s }' out/tests.log
+exit $status

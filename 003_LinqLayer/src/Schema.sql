@@ -7,3 +7,11 @@ CREATE TABLE tblEmployees (fldEmployeeID int IDENTITY(1,1) NOT NULL, fldFirstNam
 GO
 INSERT INTO tblEmployees (fldFirstName, fldLastName) VALUES ('Office', 'Manager')
 GO
+CREATE TABLE tblCurrentEvents (fldEventID int IDENTITY(1,1) NOT NULL, fldID int NULL, fldEventTypeID int NULL, fldEmployeeID int NULL,
+  fldContactID int NULL, fldCompanyName nvarchar(255) NULL, fldDate datetime NULL, fldTime datetime NULL, fldDesc nvarchar(255) NULL,
+  fldEventNotes nvarchar(max) NULL, fldEventFrom nvarchar(255) NULL, fldDone bit NULL, fldPriority int NULL, fldReminderDate datetime NULL,
+  fldActivityListDate datetime NULL, fldEstimateQuarter int NULL, fldPopupOption int NULL, fldPopupSnoozeInterval int NULL,
+  fldPopupSnoozeUnits int NULL, fldCompletedFromActivityList bit NULL, fldDisplayBalloonInEventManager bit NULL, fldDismissed bit NULL,
+  fldBudgetHours float NULL, fldUnread bit NULL, fldEntryID nvarchar(255) NULL,
+  CONSTRAINT PK_tblCurrentEvents PRIMARY KEY (fldEventID))
+GO

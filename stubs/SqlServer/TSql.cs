@@ -294,7 +294,8 @@ namespace SqlServerStandIn
             if (i < d.Count && d[i].IsOp("("))
             {
                 int c = Close(d, i);
-                type += "(" + Emit(d.GetRange(i + 1, c - i - 1)) + ")";
+                string size = Emit(d.GetRange(i + 1, c - i - 1));
+                if (!size.Equals("max", StringComparison.OrdinalIgnoreCase)) type += "(" + size + ")"; // no size: max
                 i = c + 1;
             }
             var rest = d.GetRange(i, d.Count - i);

@@ -3,7 +3,7 @@
 set -uo pipefail
 cd "$(dirname "$0")"
 . ./env.sh
-dotnet build All.sln -nologo -v q || exit 1
+dotnet build All.sln -nologo -v q -clp:ErrorsOnly || exit 1
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 mono "$runner" */tests/bin/Debug/net48/*.Tests.dll -parallel none | tee out/tests.log
 status=${PIPESTATUS[0]}

@@ -393,4 +393,12 @@ Public Class Activity
         Dispose(True)
         GC.SuppressFinalize(Me)
     End Sub
+    ''' <summary>The reminder units of GetReminderDate.</summary>
+    Public Enum olReminderUnits
+        Minutes = 1
+        Hours = 2
+        Days = 3
+        Weeks = 4
+        Months = 5
+    End Enum
 End Class

@@ -11,7 +11,7 @@ Public Class CallsManager
     ''' </summary>
     Private db As New OfficeToolsDataContext(Utility.GetSQLConnectionString)
     Public Sub New()
-        For Each item In (From x In db.tblCalls _
+        For Each item As tblCall In (From x In db.tblCalls _
                           Select x)
             Dim c As New Calls(item)
             Me.Add(c)
@@ -22,7 +22,7 @@ Public Class CallsManager
     ''' Newest calls first, by descending CallID.
     ''' </summary>
     Public Sub New(ByVal ContactID As Integer)
-        For Each item In (From x In db.tblCalls _
+        For Each item As tblCall In (From x In db.tblCalls _
                           Where x.fldContactID = ContactID) _
                           .OrderByDescending(Function(x) x.fldCallID)
             Dim c As New Calls(item)
@@ -35,7 +35,7 @@ Public Class CallsManager
     ''' </summary>
     Public Sub New(ByVal ContactID As Integer, ByVal Completed As Boolean)
         If Completed = True Then
-            For Each item In (From x In db.tblCalls _
+            For Each item As tblCall In (From x In db.tblCalls _
                         Where x.fldContactID = ContactID) _
                         .OrderByDescending(Function(x) x.fldCallID)
                 Dim c As New Calls(item)
@@ -43,7 +43,7 @@ Public Class CallsManager
             Next
 
         Else
-            For Each item In (From x In db.tblCalls _
+            For Each item As tblCall In (From x In db.tblCalls _
                         Where x.fldContactID = ContactID _
                         And x.fldCompleted = Completed) _
                         .OrderByDescending(Function(x) x.fldCallID)
@@ -63,7 +63,7 @@ Public Class CallsManager
     End Function
 
     Public Sub Save()
-        For Each item In Me
+        For Each item As Calls In Me
             ' CallID 0 marks an item never saved. It is queued for insert before the submit.
             If (item.CallID = 0) Then
                 db.tblCalls.InsertOnSubmit(item.CallsTable)
@@ -128,7 +128,7 @@ Public Class CallsManager
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         ' Disposes each item, then the context. Later calls do nothing.
         If Not Me.disposedValue Then
-            For Each item In Me
+            For Each item As Calls In Me
                 item.Dispose()
             Next
             Me.Clear()

@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 ''' <summary>
 ''' A list of ContactName filled from tblContacts by its constructors. Each constructor picks a
 ''' filter, reads all matching rows through the one shared connection and adds them in query order.

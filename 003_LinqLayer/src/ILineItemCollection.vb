@@ -21,5 +21,5 @@ Public Interface ILineItemCollection
   Sub OverrideExpenseTotal(ByVal [Override] As Double)
   Sub OverrideDiscountTotal(ByVal [Override] As Double)
   Sub OverrideFinanceTotal(ByVal [Override] As Double)
-  Property LevelOfDetail As Invoice_MK2.Level_Of_Detail
+  Property LevelOfDetail As InvoiceManager.InvoiceDetailLevel
 End Interface

@@ -1102,6 +1102,11 @@ Partial Public Class Invoice
         Private _SortOrder As Double
         Private _Desc As String
         Private _SubItems As List(Of PartialStaffDetail)
+        Public ReadOnly Property SubItems() As Object Implements IPartialLineItem.SubItems
+            Get
+                Return _SubItems
+            End Get
+        End Property
         Public Sub New(ByVal Amount As Double, ByVal [Override] As Double)
             _OriginalAmount = Amount
             _Override = [Override]

@@ -306,7 +306,7 @@ Public Class TimeCardSummaryView
         ' list. It is disposed at the end of this block.
         Using companyItem As New MyCompany(GetEmployeeCompanyID(GetEmployeeID))
             Me.EmployeeList = New EmployeeManager()
-            Me.ContactList = New ContactNameManager(, companyItem.MyCompany1.TimeCardClientsOnly)
+            Me.ContactList = New ContactNameManager(True, companyItem.MyCompany1.TimeCardClientsOnly)
             Me.WorkCodeList = New WorkCodeManager
         End Using
         ' cboEmployee binds to the EmployeeList resource, so the list must be assigned above

@@ -241,7 +241,7 @@ Partial Module Utility
         End If
     End Function
 
-    Function DBA(ByVal Name As String, ByVal varDBA) As String
+    Function DBA(ByVal Name As String, ByVal varDBA As Object) As String
         If nz(varDBA, "") = "" Then
             DBA = Name
         Else

@@ -180,6 +180,27 @@ Partial Module Utility
     End Function
 
     ''' <summary>
+    ''' Reads a time typed as text ("9:30", "9:30 PM", "930", "9") into Result (on today's date).
+    ''' Returns False, leaving Result as it was, when the text is not a time.
+    ''' </summary>
+    Public Function ValidateTime(ByVal value As String, ByRef Result As Date, ByVal Unused As Object) As Boolean
+        Dim text As String = nz(value, "").Trim().ToUpper()
+        Dim pm As Boolean = text.EndsWith("P") OrElse text.EndsWith("PM")
+        Dim am As Boolean = text.EndsWith("A") OrElse text.EndsWith("AM")
+        text = text.TrimEnd("M"c, "A"c, "P"c).Trim()
+        Dim h As Integer, m As Integer
+        Dim parts() As String = text.Split(":"c, "."c)
+        If parts.Length = 1 AndAlso text.Length > 2 Then parts = New String() {text.Substring(0, text.Length - 2), text.Substring(text.Length - 2)}
+        If parts.Length > 2 OrElse Not Integer.TryParse(parts(0), h) Then Return False
+        If parts.Length = 2 AndAlso Not Integer.TryParse(parts(1), m) Then Return False
+        If pm AndAlso h < 12 Then h += 12
+        If am AndAlso h = 12 Then h = 0
+        If h < 0 OrElse h > 23 OrElse m < 0 OrElse m > 59 Then Return False
+        Result = Date.Today.AddHours(h).AddMinutes(m)
+        Return True
+    End Function
+
+    ''' <summary>
     ''' Takes a string entered in MM/DD/YY, or MM/DD/YYYY format and returns 
     ''' a proper date value.
     ''' </summary>

@@ -317,6 +317,14 @@ Partial Module Utility
 
 #Region "Misc Utilities"
 
+    ''' <summary>
+    ''' Shows the status window with the given text, creating it when there is none.
+    ''' </summary>
+    Public Sub DisplayStatusText(ByVal StatusText As String, ByVal Caption As String)
+        If _StatusText Is Nothing OrElse _StatusText.IsDisposed Then _StatusText = New StatusText
+        _StatusText.ShowStatus(StatusText, Caption)
+    End Sub
+
     Public Sub CloseStatusText()
         ' The field is cleared even when the form was already disposed elsewhere, so a later call
         ' is a no-op.

@@ -235,6 +235,11 @@ Partial Module Utility
         End Select
 
     End Sub
+    ''' <summary>Refilters the activity list window, when one is shown.</summary>
+    Public Sub RefreshActivityList()
+        If ActivityForm IsNot Nothing Then ActivityForm.Filter()
+    End Sub
+
     Public Sub UpdateActivityList(ByVal thisEvent As Activity)
         Dim m As New ActivityManager
         Dim a As Activity = thisEvent
@@ -287,6 +292,41 @@ Partial Module Utility
                 Exit For
             Next
 
+        End Using
+
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' Each query loop keeps the last matching row. For most types the created date is preferred
+    ''' and the item's own date is the fallback.
+    ''' </summary>
+    ''' <summary>
+    ''' The date an activity is due: the call, to-do or appointment date, or the project's due
+    ''' date; the activity's own date for other types.
+    ''' </summary>
+    Public Function GetEventDueDate(ByVal a As Activity) As Date
+        Dim r As Date = a.EventDate
+
+        Using db As New OfficeToolsDataContext(GetSQLConnectionString)
+            Select Case a.EventTypeID
+                Case 1  'Call
+                    For Each c In From x In db.tblCalls Where x.fldCallID = a.ID
+                        r = nz(c.fldCallDate, r)
+                    Next
+                Case 2 'ToDo
+                    For Each c In From x In db.tblToDos Where x.fldToDoID = a.ID
+                        r = nz(c.fldToDoDate, r)
+                    Next
+                Case 3  'Meeting
+                    For Each c In From x In db.tblSchedules Where x.fldScheduleID = a.ID
+                        r = nz(c.fldScheduleDate, r)
+                    Next
+                Case 4, 5, 6, 8, 11, 12, 14, 15, 16  'projects
+                    For Each c In From x In db.tblProjects Where x.fldProjectID = a.ID
+                        r = nz(c.fldProjectDueDate, r)
+                    Next
+            End Select
         End Using
 
         Return r

@@ -18,7 +18,7 @@ Partial Module Utility
     ''' once. Every caller in the module shares this one context and connection.
     ''' </summary>
     Dim db As New OfficeToolsDataContext(GetSQLConnectionString)
-    Dim scalarSqlConn As New SqlClient.SqlConnection(GetSQLConnectionString)
+    Dim scalarSqlConn As New SqlConnection(GetSQLConnectionString)
 
     Private _ActivityForm As WPFActivityList
     Private _StatusText As StatusText
@@ -407,7 +407,7 @@ Partial Module Utility
         Dim r As Double = 0.0
         ' Only the first row enumerated is used. The query has no ordering, so if several rows
         ' match, which rate wins is not fixed.
-        For Each rate In rateQuery
+        For Each rate As tblProjectRate In rateQuery
             r = nz(rate.fldStaffRate, 0)
             Exit For
         Next

@@ -65,9 +65,9 @@ Partial Public Class WPFContactList
     Private ItemWidth As Double = 175
     Private TopItem As WPFListItem
     Private BottomItem As WPFListItem
-    Private IconThread As Threading.Thread
-    Private PopulateThread As Threading.Thread
-    Private ResizeThread As Threading.Thread
+    Private IconThread As System.Threading.Thread
+    Private PopulateThread As System.Threading.Thread
+    Private ResizeThread As System.Threading.Thread
 
     Private Event ItemListChanged()
     Public Event SelectedValueChanged(ByVal ID As Integer)
@@ -410,7 +410,7 @@ Partial Public Class WPFContactList
                     ' Contacts are added one Invoke at a time, so the UI thread can render and
                     ' handle input between items.
                     Dispatcher.Invoke(New BeginCreateAndAddToStack(AddressOf CreateAndAddToStack), args)
-                    Threading.Thread.Sleep(2)
+                    System.Threading.Thread.Sleep(2)
 
                 Next
             End Using

@@ -243,7 +243,7 @@ Public Class PaymentManager
     End Function
 
     Sub Save()
-        For Each pmt In Me
+        For Each pmt As Payment In Me
             If pmt.PaymentID = 0 Then
                 db.tblPayments.InsertOnSubmit(pmt.PaymentTable)
             End If

@@ -1,0 +1,96 @@
+''' <summary> A dependant of a contact (tblFamilyInfos). </summary>
+Public Class ContactDependant
+    Implements IDisposable
+
+    Public Sub New()
+        DependantTable = New tblFamilyInfo
+    End Sub
+
+    Public Sub New(ByVal Row As tblFamilyInfo)
+        DependantTable = Row
+    End Sub
+
+    Private _DependantTable As tblFamilyInfo
+    Public Property DependantTable() As tblFamilyInfo
+        Get
+            Return _DependantTable
+        End Get
+        Set(ByVal value As tblFamilyInfo)
+            _DependantTable = value
+        End Set
+    End Property
+
+    Public ReadOnly Property DependantID() As Integer
+        Get
+            Return nz(DependantTable.fldFamilyInfoID, 0)
+        End Get
+    End Property
+
+    Public Property ContactID() As Integer
+        Get
+            Return nz(DependantTable.fldContactID, 0)
+        End Get
+        Set(ByVal value As Integer)
+            DependantTable.fldContactID = value
+        End Set
+    End Property
+
+    Public Property FirstName() As String
+        Get
+            Return nz(DependantTable.fldFirstName, "")
+        End Get
+        Set(ByVal value As String)
+            DependantTable.fldFirstName = value
+        End Set
+    End Property
+
+    Public Property LastName() As String
+        Get
+            Return nz(DependantTable.fldLastName, "")
+        End Get
+        Set(ByVal value As String)
+            DependantTable.fldLastName = value
+        End Set
+    End Property
+
+    Public Property HomePhone() As String
+        Get
+            Return nz(DependantTable.fldHomePhone, "")
+        End Get
+        Set(ByVal value As String)
+            DependantTable.fldHomePhone = value
+        End Set
+    End Property
+
+    Public Property WorkPhone() As String
+        Get
+            Return nz(DependantTable.fldWorkPhone, "")
+        End Get
+        Set(ByVal value As String)
+            DependantTable.fldWorkPhone = value
+        End Set
+    End Property
+
+    Public Property WorkPhoneExt() As String
+        Get
+            Return nz(DependantTable.fldWorkPhoneExt, "")
+        End Get
+        Set(ByVal value As String)
+            DependantTable.fldWorkPhoneExt = value
+        End Set
+    End Property
+
+    Public Property MobileNumber() As String
+        Get
+            Return nz(DependantTable.fldMobileNumber, "")
+        End Get
+        Set(ByVal value As String)
+            DependantTable.fldMobileNumber = value
+        End Set
+    End Property
+
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _DependantTable = Nothing
+    End Sub
+End Class

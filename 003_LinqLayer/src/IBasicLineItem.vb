@@ -1,0 +1,3 @@
+''' <summary>A time line of an invoice, at any level of detail.</summary>
+Public Interface IBasicLineItem
+End Interface

@@ -1,0 +1,3 @@
+''' <summary>An expense line of an invoice.</summary>
+Public Interface IExpenseLineItem
+End Interface

@@ -152,5 +152,22 @@ namespace BusinessLayer
                 return false;
             }
         }
+    
+        /// <summary>
+        /// A name made fit for a folder: the characters a path cannot hold (\ / : * ? " &lt; &gt; |),
+        /// apostrophes and line breaks are dropped, as are trailing and leading periods.
+        /// </summary>
+        internal static string PathFriendly(string name)
+        {
+            System.Text.StringBuilder sb = new System.Text.StringBuilder();
+            foreach (char ch in name)
+            {
+                if ("\\/:*?\"<>|'\r\n".IndexOf(ch) < 0)
+                {
+                    sb.Append(ch);
+                }
+            }
+            return sb.ToString().TrimEnd('.').TrimStart('.');
+        }
     }
 }

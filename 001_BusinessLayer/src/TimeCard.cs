@@ -159,12 +159,12 @@ namespace BusinessLayer
                 #endregion
 
                 DateTime NextPayPeriod;
-                // The stored weekday counts from 1 for Sunday, while DayOfWeek counts from 0, so 2
-                // to 7 shift down by one and 1 becomes 7.
+                // The stored weekday counts from 1 for Sunday, while DayOfWeek counts from 0, so
+                // every value shifts down by one and 1 becomes 0, Sunday.
                 int PayPeriodEnding = int.Parse(r["fldPeriodEndingWeekDay"].ToString());
                 if (PayPeriodEnding == 1)
                 {
-                    PayPeriodEnding = 7;
+                    PayPeriodEnding = 0;
                 }
                 else
                 {

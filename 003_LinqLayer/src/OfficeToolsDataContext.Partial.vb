@@ -92,7 +92,7 @@ Partial Public Class tblContact
     End Property
 
     Private _tblDocuments As New EntitySet(Of tblDocument)
-    <Association(Name:="tblContact_tblDocuments", Storage:="_tblDocuments", ThisKey:="fldContactID", OtherKey:="fldContactID")> _
+    <Association(Name:="tblContact_tblDocuments", Storage:="_tblDocuments", ThisKey:="fldContactID", OtherKey:="fldDocumentCompanyID")> _
     Public Property tblDocuments() As EntitySet(Of tblDocument)
         Get
             Return _tblDocuments

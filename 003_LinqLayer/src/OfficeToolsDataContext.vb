@@ -1015,8 +1015,6 @@ Partial Public Class tblDocument
     Public Property fldDocumentPrivate As Boolean?
     <Column(Storage:="_fldDocumentPath", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldDocumentPath As String
-    <Column(Storage:="_fldContactID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldContactID As Integer?
     <Column(Storage:="_UploadDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property UploadDate As Date?
 End Class
@@ -1463,10 +1461,10 @@ End Class
 Partial Public Class tblEmployeeBillingRate
     <Column(Storage:="_fldEmployeeBillingRateID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
     Public Property fldEmployeeBillingRateID As Integer
-    <Column(Storage:="_fldBillingRateWorkCodeID", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldBillingRateWorkCodeID As Double?
-    <Column(Storage:="_fldBillingRateEmployeeID", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldBillingRateEmployeeID As Double?
+    <Column(Storage:="_fldBillingRateWorkCodeID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldBillingRateWorkCodeID As Integer?
+    <Column(Storage:="_fldBillingRateEmployeeID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldBillingRateEmployeeID As Integer?
     <Column(Storage:="_fldStaffRate", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldStaffRate As Double?
 End Class
@@ -1843,6 +1841,12 @@ Partial Public Class tblMyCompanyInfo
     Public Property fldCity As String
     <Column(Storage:="_fldCompanyTypeID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCompanyTypeID As Integer?
+    <Column(Storage:="_fldDocumentManageFoldersSelection", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldDocumentManageFoldersSelection As Integer?
+    <Column(Storage:="_fldDocManageFileType", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldDocManageFileType As Boolean?
+    <Column(Storage:="_fldProjectBudgetUsesTimeCards", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectBudgetUsesTimeCards As Boolean?
 End Class
 
 <Table(Name:="dbo.tblNotes")> _
@@ -2117,6 +2121,8 @@ Partial Public Class tblProject
     Public Property fldPromisedDate As Date?
     <Column(Storage:="_fldCreatedDateTime", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCreatedDateTime As Date?
+    <Column(Storage:="_fldProjectInvoiceCodeID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectInvoiceCodeID As Integer?
 End Class
 
 <Table(Name:="dbo.tblProjectAssignStaff")> _
@@ -2129,8 +2135,8 @@ Partial Public Class tblProjectAssignStaff
     Public Property fldEmployeeID As Integer?
     <Column(Storage:="_fldActualHours", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldActualHours As Double?
-    <Column(Storage:="_fldActualDollars", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldActualDollars As String
+    <Column(Storage:="_fldActualDollars", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldActualDollars As Double?
     <Column(Storage:="_fldStaffRate", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldStaffRate As Double?
 End Class
@@ -2899,6 +2905,8 @@ Partial Public Class valTblWorkCode
     Public Property qbSalaryListID As String
     <Column(Storage:="_qbHourlyListID", DbType:="NVarChar(50)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property qbHourlyListID As String
+    <Column(Storage:="_fldWorkCodeInvoiceCodeID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldWorkCodeInvoiceCodeID As Integer?
 End Class
 
 <Table(Name:="dbo.valtblContactCustom5")> _

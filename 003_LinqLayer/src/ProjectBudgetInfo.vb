@@ -40,8 +40,8 @@ Public Class ProjectBudgetInfo
             Dim project = db.tblProjects.FirstOrDefault(Function(x) x.fldProjectID = ProjectID)
             If project Is Nothing Then Exit Sub
             Dim staff = (From s In db.tblProjectAssignStaffs Where s.fldProjectID = ProjectID).ToList()
-            project.fldProjectActualHours = staff.Sum(Function(s) nz(s.fldActualHours, 0))
-            project.fldProjectActualDollars = staff.Sum(Function(s) nz(s.fldActualDollars, 0))
+            project.fldProjectActualHours = staff.Sum(Function(s) s.fldActualHours.GetValueOrDefault())
+            project.fldProjectActualDollars = staff.Sum(Function(s) s.fldActualDollars.GetValueOrDefault())
             db.SubmitChanges()
         End Using
     End Sub

@@ -248,8 +248,11 @@ namespace SqlServerStandIn
             return textColumns.Contains(name);
         }
 
+        static readonly bool Log = Environment.GetEnvironmentVariable("SQLSERVER_STANDIN_LOG") != null;
+
         public IEnumerable<Result> Execute(string batch, Dictionary<string, Param> parameters)
         {
+            if (Log) Console.WriteLine("-- " + batch + (parameters == null ? "" : " -- " + string.Join(", ", parameters.Select(p => p.Key + "=" + p.Value.Value))));
             List<Statement> statements;
             try
             {

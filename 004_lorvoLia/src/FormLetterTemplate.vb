@@ -962,7 +962,7 @@ Public Class FormLetterTemplate
             If Loc IsNot Nothing Then
               ' The first matching location's Replace removes every key. The blanking Replace
               ' after the loop therefore has effect only when no location matched.
-              Using EventLocM As New LinqLayer.EventLocationManager(LinqLayer.EventLocation.Location_Type.ProjectStatusList)
+              Using EventLocM As New LinqLayer.EventLocationManager(LinqLayer.EventLocation.Location_Type.ProjectLocations)
                 For Each cll In (From EL As LinqLayer.EventLocation In EventLocM _
                                 Where EL.LocationID = Loc.LocationID)
                   newtext = newtext.Replace(field.Key, cll.LocationDesc)

@@ -133,13 +133,13 @@ Public Class HomeEditorForm
             LetterList = New LinqLayer.FormLetterManager(CType(LetterType, LinqLayer.FormLetter.Form_Letter_Type))
             ' Letters are ordered by Title. Positions in this binding source, and the index handed
             ' to the print screens, refer to this order.
-            FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title)
+            FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title).ToList()
             FormLetterManagerBindingSource.ResetBindings(False)
 
             ' FieldList holds only the merge fields of this letter type. The ReplaceMergeField
             ' functions replace only the tokens in this list.
             FieldList = LetterList.GetFormLetterFields(LetterType)
-            MergeFieldBindingSource.DataSource = (From FieldItem In FieldList Order By FieldItem.Description)
+            MergeFieldBindingSource.DataSource = (From FieldItem In FieldList Order By FieldItem.Description).ToList()
             MergeFieldBindingSource.ResetBindings(False)
         End If
     End Sub
@@ -244,7 +244,7 @@ Public Class HomeEditorForm
         LetterList.Save(NewLetter)
 
         LetterList = New LinqLayer.FormLetterManager(cboLetterTypes.SelectedIndex)
-        FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title)
+        FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title).ToList()
         Dim myCurrentID As Integer = 0
         Dim myTimeOut As Integer = 0
 
@@ -274,7 +274,7 @@ Public Class HomeEditorForm
         If MyResponse = MsgBoxResult.No Then Return
         LetterList.Delete(currentLetter)
         LetterList = New LinqLayer.FormLetterManager(cboLetterTypes.SelectedIndex)
-        FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title)
+        FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title).ToList()
         FormLetterManagerBindingSource.MovePrevious()
     End Sub
 

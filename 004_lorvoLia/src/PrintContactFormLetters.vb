@@ -15,7 +15,7 @@ Public Class PrintContactFormLetters
 #Region " Data Definition "
     Private _ContactList As New LinqLayer.ContactManager(New Object())
     Private _ContactNameList As New LinqLayer.ContactNameManager(True)
-    Private _FormLetters As New LinqLayer.FormLetterManager(LinqLayer.FormLetter.Form_Letter_Type.Contact)
+    Private _FormLetters As New LinqLayer.FormLetterManager(LinqLayer.FormLetter.Form_Letter_Type.Client_Services)
     Private _MyCompany As New LinqLayer.MyCompany
     Private template As FormLetterTemplate
     ''' <summary>
@@ -38,11 +38,11 @@ Public Class PrintContactFormLetters
         Dim pm As New LinqLayer.ProfessionManager(True)
 
 
-        FormLetterSource.DataSource = From i In FormLetters Order By i.Title
-        ContactSource.DataSource = From i In ContactNameList Order By i.Name
-        ContactTypeSource.DataSource = From i In contactTypeMgr Order By i.Description
-        EntityTypeSource.DataSource = From i In etm Order By i.Description
-        ProfessionSource.DataSource = From i In pm Order By i.Description
+        FormLetterSource.DataSource = (From i In FormLetters Order By i.Title).ToList()
+        ContactSource.DataSource = (From i In ContactNameList Order By i.Name).ToList()
+        ContactTypeSource.DataSource = (From i In contactTypeMgr Order By i.Description).ToList()
+        EntityTypeSource.DataSource = (From i In etm Order By i.Description).ToList()
+        ProfessionSource.DataSource = (From i In pm Order By i.Description).ToList()
         ' Feeds the caption bindings on the service check boxes. MoveFirst makes them read the
         ' first company row.
         MyCompanySource.DataSource = MyCompany.MyCompany1
@@ -79,10 +79,10 @@ Public Class PrintContactFormLetters
         ' Unlike the other constructor, form letters here keep the manager's order and are not
         ' sorted by Title.
         FormLetterSource.DataSource = FormLetters
-        ContactSource.DataSource = From i In ContactNameList Order By i.Name
-        ContactTypeSource.DataSource = From i In contactTypeMgr Order By i.Description
-        EntityTypeSource.DataSource = From i In etm Order By i.Description
-        ProfessionSource.DataSource = From i In pm Order By i.Description
+        ContactSource.DataSource = (From i In ContactNameList Order By i.Name).ToList()
+        ContactTypeSource.DataSource = (From i In contactTypeMgr Order By i.Description).ToList()
+        EntityTypeSource.DataSource = (From i In etm Order By i.Description).ToList()
+        ProfessionSource.DataSource = (From i In pm Order By i.Description).ToList()
         MyCompanySource.DataSource = MyCompany.MyCompany1
         MyCompanySource.MoveFirst()
         CloseEventHandled = False
@@ -724,7 +724,7 @@ Public Class PrintContactFormLetters
                 ' Skip this entry
             Else
                 Dim LetterTemplate As New FormLetterTemplate
-                LetterTemplate.FormLetterType = LinqLayer.FormLetter.Form_Letter_Type.Contact
+                LetterTemplate.FormLetterType = LinqLayer.FormLetter.Form_Letter_Type.Client_Services
 
                 ' The date and, for standard letters, the address block are merged into the body
                 ' before the merge fields are replaced below.
@@ -772,6 +772,7 @@ Public Class PrintContactFormLetters
                 LetterTemplate.State = contactItem.StateName
                 LetterTemplate.Zip = contactItem.ZipCode
                 LetterTemplate.CompanyName = contactItem.CompanyName
+                LetterTemplate.ContactID = contactItem.ContactID
 
                 ' Company details are reloaded and disposed for every contact.
                 Using mc As New LinqLayer.MyCompany()
@@ -901,7 +902,7 @@ Public Class PrintContactFormLetters
                 ' Skip this entry
             Else
                 Dim LetterTemplate As New FormLetterTemplate
-                LetterTemplate.FormLetterType = LinqLayer.FormLetter.Form_Letter_Type.Contact
+                LetterTemplate.FormLetterType = LinqLayer.FormLetter.Form_Letter_Type.Client_Services
 
                 LetterTemplate.Title = selectedTemplate.Title
                 LetterTemplate.EmployeeName = GetEmployeeName(contactItem.AssignedEmpID)

@@ -67,27 +67,27 @@ Public Class PrintProjectFormLetters
         Dim employees = New EmployeeManager(True)
 
         ' Load combo boxes etc
-        ProjectDescriptionManagerBindingSource.DataSource = From item As ProjectDescription In New ProjectDescriptionManager() _
-                                                            Order By item.Description
+        ProjectDescriptionManagerBindingSource.DataSource = (From item As ProjectDescription In New ProjectDescriptionManager() _
+                                                            Order By item.Description).ToList()
 
-        ContactNameManagerBindingSource.DataSource = From item As ContactName In New ContactNameManager(True) _
-                                                     Order By item.Name
+        ContactNameManagerBindingSource.DataSource = (From item As ContactName In New ContactNameManager(True) _
+                                                     Order By item.Name).ToList()
 
-        ContactTypeManagerBindingSource.DataSource = From item As ContactType In New ContactTypeManager() _
-                                                        Order By item.Description
+        ContactTypeManagerBindingSource.DataSource = (From item As ContactType In New ContactTypeManager() _
+                                                        Order By item.Description).ToList()
 
-        EntityTypeManagerBindingSource.DataSource = From item As EntityType In New EntityTypeManager() _
-                                                    Order By item.Description
+        EntityTypeManagerBindingSource.DataSource = (From item As EntityType In New EntityTypeManager() _
+                                                    Order By item.Description).ToList()
 
         ' Staff lists are ordered by SortOrder rather than by name.
-        StatusEmployeeSource.DataSource = From z As Employee In employees Order By z.SortOrder
-        EmployeeManagerBindingSource.DataSource = From z As Employee In employees Order By z.SortOrder
+        StatusEmployeeSource.DataSource = (From z As Employee In employees Order By z.SortOrder).ToList()
+        EmployeeManagerBindingSource.DataSource = (From z As Employee In employees Order By z.SortOrder).ToList()
 
-        AssignmentDescManagerBindingSource.DataSource = From item As AssignmentDesc In New AssignmentDescManager() _
-                                                        Order By item.ProjectStatusDesc
+        AssignmentDescManagerBindingSource.DataSource = (From item As AssignmentDesc In New AssignmentDescManager() _
+                                                        Order By item.ProjectStatusDesc).ToList()
 
-        FormLetterManagerBindingSource.DataSource = From item As FormLetter In FormLetters() _
-                                                    Order By item.Title
+        FormLetterManagerBindingSource.DataSource = (From item As FormLetter In FormLetters() _
+                                                    Order By item.Title).ToList()
 
 
         ' Offers the current year minus 15 through the current year plus 10, 26 entries in all.
@@ -500,7 +500,7 @@ Public Class PrintProjectFormLetters
             ' A selected company takes precedence over contacts picked through SelectClients.
             ' ContactList is a field, so the list built here is reused on later runs unless its
             ' Count is zero or Clear Filters empties it.
-            ContactList = New ContactManager(CInt(cboCompanyName.SelectedValue), ContactManager.ID_Type.Contact, -1)
+            ContactList = New ContactManager(CInt(cboCompanyName.SelectedValue), ContactManager.ID_Type.ContactID, -1)
         ElseIf ContactList.Count = 0 Then
             ContactList = New ContactManager(True, -1)
         End If
@@ -705,7 +705,7 @@ Public Class PrintProjectFormLetters
         If cboCompanyName.SelectedIndex <> -1 Then
             ' Same contact-list rule as GetFormLetters. A selected company replaces any picked
             ' contacts, and the result persists in the field.
-            ContactList = New ContactManager(CInt(cboCompanyName.SelectedValue), ContactManager.ID_Type.Contact, -1)
+            ContactList = New ContactManager(CInt(cboCompanyName.SelectedValue), ContactManager.ID_Type.ContactID, -1)
         ElseIf ContactList.Count = 0 Then
             ContactList = New ContactManager(True, -1)
         End If

@@ -16,7 +16,7 @@ Public Class SelectClients
         If SelectedContacts.Count = 0 Then
             cmdRemove.Enabled = False
         End If
-        ContactSource.DataSource = From i In ContactNameList Order By i.Name Ascending
+        ContactSource.DataSource = (From i In ContactNameList Order By i.Name Ascending).ToList()
     End Sub
 
     Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click

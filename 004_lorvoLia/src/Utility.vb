@@ -89,6 +89,27 @@ Module Utility
     End Function
 
 #Region "Threaded Progress Section"
+    ''' <summary>
+    ''' Shows the progress window with Value out of Maximum, on the editor's thread when called
+    ''' from another one.
+    ''' </summary>
+    Public Sub DisplayProgress(ByVal ProgressText As String, ByVal Maximum As Integer, ByVal Value As Integer)
+        Dim args As Object() = {ProgressText, Value, Maximum}
+        If HomeForm IsNot Nothing AndAlso HomeForm.IsHandleCreated AndAlso HomeForm.InvokeRequired Then
+            HomeForm.Invoke(New Action(Of Object())(AddressOf OnDisplayProgress), New Object() {args})
+        Else
+            OnDisplayProgress(args)
+        End If
+    End Sub
+
+    Public Sub HideProgress()
+        If Progress IsNot Nothing AndAlso Not Progress.IsDisposed Then
+            Progress.Close()
+            Progress.Dispose()
+        End If
+        Progress = Nothing
+    End Sub
+
     'we can use this in non UI threads
     Private Sub OnDisplayProgress(Args As Object())
         Try

@@ -290,9 +290,11 @@ Public Class ContactManager
     ''' <param name="C">Contact to add the altcontact to.</param>
     ''' <returns></returns>
     Public Function AddAltContact(C As Contact) As AltContact
-        ' This only adds to the contact's collection; nothing is marked for insert in db here.
+        ' The new alt contact is marked for insert, so the next Save of the contact stores it.
         Dim ac As New AltContact
+        ac.ContactID = C.ContactID
         C.AltContacts.Add(ac)
+        db.tblAltContacts.InsertOnSubmit(ac.AltContactTable)
         Return ac
     End Function
 

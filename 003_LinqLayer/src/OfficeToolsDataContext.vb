@@ -409,14 +409,14 @@ Partial Public Class tblCall
     Public Property fldCompletedStaffID As Integer?
     <Column(Storage:="_fldReminderDateTime", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldReminderDateTime As Date?
-    <Column(Storage:="_fldPopup", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldPopup As String
+    <Column(Storage:="_fldPopup", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldPopup As Boolean?
     <Column(Storage:="_fldModifiedDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldModifiedDate As Date?
     <Column(Storage:="_fldModifiedBy", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldModifiedBy As Integer?
-    <Column(Storage:="_fldCallFor", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldCallFor As String
+    <Column(Storage:="_fldCallFor", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldCallFor As Integer?
     <Column(Storage:="_fldCallDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCallDate As Date?
     <Column(Storage:="_fldCallTime", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
@@ -2535,26 +2535,26 @@ End Class
 Partial Public Class tblToDo
     <Column(Storage:="_fldToDoID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
     Public Property fldToDoID As Integer
-    <Column(Storage:="_fldToDoContactID", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldToDoContactID As Boolean?
-    <Column(Storage:="_fldToDoPriority", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldToDoPriority As String
-    <Column(Storage:="_fldToDoCompleted", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldToDoCompleted As String
+    <Column(Storage:="_fldToDoContactID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldToDoContactID As Integer?
+    <Column(Storage:="_fldToDoPriority", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldToDoPriority As Integer?
+    <Column(Storage:="_fldToDoCompleted", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldToDoCompleted As Boolean?
     <Column(Storage:="_fldToDoCompletedDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldToDoCompletedDate As Date?
     <Column(Storage:="_fldToDoCompletedStaffID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldToDoCompletedStaffID As Integer?
-    <Column(Storage:="_fldToDoPopup", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldToDoPopup As String
-    <Column(Storage:="_fldToDoReminderOn", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldToDoReminderOn As String
+    <Column(Storage:="_fldToDoPopup", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldToDoPopup As Boolean?
+    <Column(Storage:="_fldToDoReminderOn", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldToDoReminderOn As Boolean?
     <Column(Storage:="_fldToDoReminderDateTime", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldToDoReminderDateTime As Date?
-    <Column(Storage:="_fldToDoReminderUnit", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldToDoReminderUnit As String
-    <Column(Storage:="_fldToDoReminderValue", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldToDoReminderValue As String
+    <Column(Storage:="_fldToDoReminderUnit", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldToDoReminderUnit As Integer?
+    <Column(Storage:="_fldToDoReminderValue", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldToDoReminderValue As Integer?
     <Column(Storage:="_fldModifiedDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldModifiedDate As Date?
     <Column(Storage:="_fldModifiedBy", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _

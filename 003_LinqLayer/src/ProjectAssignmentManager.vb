@@ -44,6 +44,8 @@ Public Class ProjectAssignmentManager
         ' entry and sends whatever changes the context tracks.
         If Assign.StatusID = 0 Then
             db.tblProjectStatus.InsertOnSubmit(Assign.AssignmentTable)
+            ' The status is stored first, so the relation below gets its new StatusID.
+            db.SubmitChanges()
             If Assign.ProjectID <> 0 AndAlso Not RelationExists(Assign.ProjectID, Assign.StatusID) Then
                 Dim AssignRele As New tblProjectStatusRelation
                 AssignRele.fldProjectID = Assign.ProjectID
@@ -61,6 +63,7 @@ Public Class ProjectAssignmentManager
 
             If Assign.StatusID = 0 Then
                 db.tblProjectStatus.InsertOnSubmit(Assign.AssignmentTable)
+                db.SubmitChanges()
                 If Assign.ProjectID <> 0 AndAlso Not RelationExists(Assign.ProjectID, Assign.StatusID) Then
                     Dim AssignRele As New tblProjectStatusRelation
                     AssignRele.fldProjectID = Assign.ProjectID

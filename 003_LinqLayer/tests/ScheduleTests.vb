@@ -1,0 +1,84 @@
+Public Class ScheduleTests
+    Private Shared Function NewContactID() As Integer
+        Return CInt(Db.Run("INSERT INTO tblContacts (fldCompanyName, fldCurrent) VALUES (@n, 1); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@n", Unique("Client")))
+    End Function
+
+    <Fact>
+    Public Sub AnAppointmentIsSavedWithItsActivityListEntryWhichCompletesTheAppointment()
+        Dim contactID As Integer = NewContactID()
+        Dim id As Integer
+        Using sm As New ScheduleManager(1, contactID)
+            Dim s As Schedule = sm.AddNew()
+            s.EmployeeID = 1
+            s.ContactID = contactID
+            s.ScheduleDate = Date.Today.AddDays(2)
+            s.Notes = "Year-end review"
+            s.Popup = True
+            sm.Save(s)
+            id = s.ScheduleID
+        End Using
+        Assert.NotEqual(0, id)
+        Dim eventID As Integer = Utility.GetEventID(id, 3, 1)
+        Assert.NotEqual(0, eventID)
+        Using am As New ActivityManager()
+            Dim a As Activity = am.GetActivity(eventID)
+            Assert.Equal(contactID, a.ContactID)
+            Utility.CompleteActivityListEvent(a)
+        End Using
+        Assert.Equal(True, Db.Run("SELECT fldScheduleCompleted FROM tblSchedule WHERE fldScheduleID = @s", "@s", id))
+    End Sub
+
+    <Fact>
+    Public Sub CallsAndToDosAreSavedOnTheActivityListAndDeleted()
+        Dim contactID As Integer = NewContactID()
+        Using cm As New CallsManager(contactID)
+            Dim c As Calls = cm.AddNew()
+            c.ContactID = contactID
+            c.CallFor = 1
+            c.CallDate = Date.Today
+            c.Subject = "Call back about invoice"
+            c.Popup = True
+            c.ReminderDateTime = Date.Now
+            cm.Save(c)
+            Assert.NotEqual(0, c.CallID)
+            Dim eventID As Integer = Utility.GetEventID(c.CallID, 1, 1)
+            Assert.NotEqual(0, eventID)
+            c.Completed = True
+            cm.Save(c)
+            Assert.Equal(True, Db.Run("SELECT fldDone FROM tblCurrentEvents WHERE fldEventID = @e", "@e", eventID))
+            cm.Delete(c)
+        End Using
+        Assert.Equal(0, Db.Run("SELECT COUNT(*) FROM tblCalls WHERE fldContactID = @c", "@c", contactID))
+        Using tm As New ToDoManager(contactID)
+            Dim t As ToDo = tm.AddNew()
+            t.ContactID = contactID
+            t.EmployeeID = 1
+            t.ToDoDate = Date.Today
+            t.Subject = "Send engagement letter"
+            t.Popup = True
+            t.ReminderDateTime = Date.Now
+            tm.Save(t)
+            Assert.NotEqual(0, Utility.GetEventID(t.ToDoID, 2, 1))
+        End Using
+        Using tm As New ToDoManager(contactID, True)
+            Assert.Equal("Send engagement letter", tm(0).Subject)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheActivityListSortsTheEmployeesOpenEvents()
+        Dim tag As String = Unique("Act")
+        Using am As New ActivityManager()
+            For Each desc In {"B", "A", "C"}
+                Dim a As Activity = am.Create()
+                a.EmployeeID = 1
+                a.Description = tag & desc
+                a.EventDate = Date.Today
+                am.Save(a)
+            Next
+        End Using
+        Using am As New ActivityManager(1, ActivityManager.OrderBy.Description, False, False)
+            Assert.Equal({tag & "A", tag & "B", tag & "C"}, am.Where(Function(a) a.Description.StartsWith(tag)).Select(Function(a) a.Description).ToArray())
+        End Using
+    End Sub
+End Class

@@ -6,7 +6,7 @@ Public Class EntityTypeManager
     Private db As New OfficeToolsDataContext(GetSQLConnectionString)
 
     Public Sub New()
-        For Each row In db.valTblEntityTypes.OrderBy(Function(x) x.fldEntityTypeDesc)
+        For Each row In db.valTblEntityTypes.OrderBy(Function(x) x.fldEntityType)
             Me.Add(New EntityType(row))
         Next
     End Sub
@@ -47,10 +47,10 @@ Public Class EntityType
 
     Public Property Description() As String
         Get
-            Return nz(EntityTypeTable.fldEntityTypeDesc, "")
+            Return nz(EntityTypeTable.fldEntityType, "")
         End Get
         Set(ByVal value As String)
-            EntityTypeTable.fldEntityTypeDesc = value
+            EntityTypeTable.fldEntityType = value
         End Set
     End Property
 

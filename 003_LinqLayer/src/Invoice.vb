@@ -40,6 +40,7 @@ Partial Public Class Invoice
     End Sub
     Public Sub New(ByVal ContactID As Integer)
         InvoiceTable = New tblInvoice
+        Me.ContactID = ContactID
         ' Assigned before the defaults for the same reason as in the parameterless constructor:
         ' the change handlers read InvoiceTimeCards.
         _LineItems = New TimeCardManager(Me)
@@ -49,6 +50,7 @@ Partial Public Class Invoice
     End Sub
     Public Sub New(ByVal ContactID As Integer, ByVal tcManager As TimeCardManager)
         InvoiceTable = New tblInvoice
+        Me.ContactID = ContactID
         ' The supplied manager is used as is, so line items built while the defaults are applied
         ' come from its cards.
         _LineItems = tcManager

@@ -165,12 +165,13 @@ Public Class InvoiceManager
             If i.InvoiceID = 0 Then
                 db.tblInvoices.InsertOnSubmit(i.InvoiceTable)
             End If
+            db.SubmitChanges()
             For Each tc In i.InvoiceTimeCards
                 If tc.InvoiceID <> i.InvoiceID Then
                     tc.InvoiceID = i.InvoiceID
                 End If
             Next
-            db.SubmitChanges()
+            i.InvoiceTimeCards.Save()
         Next
     End Sub
 
@@ -188,7 +189,8 @@ Public Class InvoiceManager
                 tc.InvoiceID = inv.InvoiceID
             End If
         Next
-        db.SubmitChanges()
+        ' The time cards belong to their own manager's context, which stores the stamp.
+        inv.InvoiceTimeCards.Save()
     End Sub
 
 

@@ -1691,8 +1691,8 @@ End Class
 
 <Table(Name:="dbo.tblInvoiceWorkCodeDescription")> _
 Partial Public Class tblInvoiceWorkCodeDescription
-    <Column(Storage:="_fldInvoiceWorkCodeDescriptionID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
-    Public Property fldInvoiceWorkCodeDescriptionID As Integer
+    <Column(Storage:="_fldID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
+    Public Property fldID As Integer
     <Column(Storage:="_fldIWCDInvoiceID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldIWCDInvoiceID As Integer?
     <Column(Storage:="_fldIWCDDescription", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
@@ -1847,6 +1847,20 @@ Partial Public Class tblMyCompanyInfo
     Public Property fldDocManageFileType As Boolean?
     <Column(Storage:="_fldProjectBudgetUsesTimeCards", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldProjectBudgetUsesTimeCards As Boolean?
+    <Column(Storage:="_fldLateChargeIntervalUnits", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldLateChargeIntervalUnits As Integer?
+    <Column(Storage:="_fldInvoiceInlineExpenses", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldInvoiceInlineExpenses As Boolean?
+    <Column(Storage:="_fldInvoicePrintAmounts", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldInvoicePrintAmounts As Boolean?
+    <Column(Storage:="_fldInvoicePrintTimeCardNotes", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldInvoicePrintTimeCardNotes As Boolean?
+    <Column(Storage:="_fldInvoicePrintWorkCodes", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldInvoicePrintWorkCodes As Boolean?
+    <Column(Storage:="_fldInvoiceUseLetterheadGraphic", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldInvoiceUseLetterheadGraphic As Boolean?
+    <Column(Storage:="_fldPrintInvoiceNumber", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldPrintInvoiceNumber As Boolean?
 End Class
 
 <Table(Name:="dbo.tblNotes")> _
@@ -2635,8 +2649,8 @@ End Class
 Partial Public Class valTblEntityType
     <Column(Storage:="_fldEntityTypeID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
     Public Property fldEntityTypeID As Integer
-    <Column(Storage:="_fldEntityTypeDesc", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldEntityTypeDesc As String
+    <Column(Storage:="_fldEntityType", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldEntityType As String
 End Class
 
 <Table(Name:="dbo.valTblFileTypes")> _
@@ -2725,8 +2739,8 @@ Partial Public Class valTblProfession
     Public Property fldProfessionID As Integer
     <Column(Storage:="_fldCurrent", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCurrent As Boolean?
-    <Column(Storage:="_fldProfessionDesc", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProfessionDesc As String
+    <Column(Storage:="_fldProfession", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProfession As String
 End Class
 
 <Table(Name:="dbo.valTblProjectDescriptions")> _

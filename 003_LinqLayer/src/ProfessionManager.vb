@@ -6,14 +6,14 @@ Public Class ProfessionManager
     Private db As New OfficeToolsDataContext(GetSQLConnectionString)
 
     Public Sub New()
-        For Each row In db.valTblProfessions.OrderBy(Function(x) x.fldProfessionDesc)
+        For Each row In db.valTblProfessions.OrderBy(Function(x) x.fldProfession)
             Me.Add(New Profession(row))
         Next
     End Sub
 
     ''' <summary>Only the current professions when Current is set, else all.</summary>
     Public Sub New(ByVal Current As Boolean)
-        For Each row In db.valTblProfessions.Where(Function(x) Not Current OrElse x.fldCurrent = True).OrderBy(Function(x) x.fldProfessionDesc)
+        For Each row In db.valTblProfessions.Where(Function(x) Not Current OrElse x.fldCurrent = True).OrderBy(Function(x) x.fldProfession)
             Me.Add(New Profession(row))
         Next
     End Sub
@@ -54,10 +54,10 @@ Public Class Profession
 
     Public Property Description() As String
         Get
-            Return nz(ProfessionTable.fldProfessionDesc, "")
+            Return nz(ProfessionTable.fldProfession, "")
         End Get
         Set(ByVal value As String)
-            ProfessionTable.fldProfessionDesc = value
+            ProfessionTable.fldProfession = value
         End Set
     End Property
 

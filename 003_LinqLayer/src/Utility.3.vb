@@ -519,7 +519,7 @@ Partial Module Utility
     Public Function GetMainDocManagementFolder() As String
         Dim rslt As String = ""
 
-        rslt = nz(DLookup("fldDocumentManagerFoldersPath", "tblMyCompanyInfo", _
+        rslt = nz(DLookup("fldDocumentManageFoldersPath", "tblMyCompanyInfo", _
                           "fldCompanyID = " & GetEmployeeCompanyID(GetEmployeeID)), "")
 
         Return rslt

@@ -45,6 +45,7 @@ namespace Outlook
     public class MailItem
     {
         public string To { get; set; } = "";
+        public string BCC { get; set; } = "";
         public string Subject { get; set; } = "";
         public string Body { get; set; } = "";
         public Attachments Attachments { get; } = new Attachments();
@@ -68,7 +69,7 @@ namespace Outlook
             string dir = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder);
             Directory.CreateDirectory(dir);
             StringBuilder text = new StringBuilder();
-            text.Append("To: ").Append(To).Append("\r\nSubject: ").Append(Subject).Append("\r\nDate: ").Append(DateTime.Now.ToString("r")).Append("\r\n");
+            text.Append("To: ").Append(To).Append("\r\nBcc: ").Append(BCC).Append("\r\nSubject: ").Append(Subject).Append("\r\nDate: ").Append(DateTime.Now.ToString("r")).Append("\r\n");
             foreach (string file in Attachments.Files)
             {
                 text.Append("X-Attachment: ").Append(file).Append("\r\n");

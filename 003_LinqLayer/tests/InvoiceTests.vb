@@ -1,0 +1,62 @@
+Imports netDumbster.smtp
+
+Public Class InvoiceTests
+    Private Shared Function NewContactID() As Integer
+        Return CInt(Db.Run("INSERT INTO tblContacts (fldCompanyName, fldCurrent) VALUES (@n, 1); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@n", Unique("Billed")))
+    End Function
+
+    <Fact>
+    Public Sub AnInvoiceIsSavedForItsContactAndStampsItsTimeCards()
+        Dim contactID As Integer = NewContactID()
+        Dim card As Integer = CInt(Db.Run("INSERT INTO tblTimeCard (fldTimeCardContactID, fldTimeCardWorkCodeID, fldTimeCardTotalTime, fldTimeCardDate) VALUES (@c, 9, 1, '2026-03-02'); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@c", contactID))
+        Dim invoiceID As Integer
+        Using im As New InvoiceManager(contactID)
+            Dim inv As Invoice = im.CreateNewInvoice(contactID)
+            inv.InvoiceDate = New Date(2026, 3, 31)
+            inv.InvoiceTimeCards.AddTimeCard(card)
+            im.Save(inv)
+            invoiceID = inv.InvoiceID
+        End Using
+        Assert.NotEqual(0, invoiceID)
+        Assert.Equal(invoiceID, Db.Run("SELECT fldTimeCardInvoiceID FROM tblTimeCard WHERE fldTimeCardID = @t", "@t", card))
+        Using im As New InvoiceManager(contactID)
+            Assert.Equal(contactID, im.Single().ContactID)
+            Assert.Equal(contactID, im.GetBillToContactID(contactID))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PaymentsAreAddedSavedAndDeleted()
+        Dim contactID As Integer = NewContactID()
+        Using pm As New PaymentManager(contactID)
+            Dim p As Payment = pm.AddNew()
+            p.ContactID = contactID
+            p.Amount = 125.5
+            p.PaymentDate = New Date(2026, 4, 1)
+            pm.Save(p)
+        End Using
+        Using pm As New PaymentManager(contactID)
+            Assert.Equal(125.5, pm.Single().Amount)
+            pm.Delete(pm.Single())
+        End Using
+        Assert.Equal(0, Db.Run("SELECT COUNT(*) FROM tblPayments WHERE fldPaymentContactID = @c", "@c", contactID))
+    End Sub
+
+    <Fact>
+    Public Sub MailGoesThroughTheCompanysSmtpServerOrOutlook()
+        Dim server As SimpleSmtpServer = SimpleSmtpServer.Start(2525)
+        Try
+            Db.Run("UPDATE tblMyCompanyInfo SET fldEmailSendType = 2, fldEmailSMTPServer = 'localhost;2525', fldEmailSMTPMailFrom = 'office@example.com', fldEmailSMTPAccount = 'office', fldEmailSMTPPassword = 'secret', fldEmailSMTPAuthenticationType = 2")
+            Assert.True(Utility.SendEmail("client@example.com", "Statement", "Your statement is attached."))
+            Assert.Equal(1, server.ReceivedEmailCount)
+            Assert.Equal("Statement", server.ReceivedEmail(0).Headers("Subject"))
+        Finally
+            server.Stop()
+        End Try
+        Db.Run("UPDATE tblMyCompanyInfo SET fldEmailSendType = 1")
+        Dim outbox As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Outbox")
+        Dim before As Integer = If(IO.Directory.Exists(outbox), IO.Directory.GetFiles(outbox).Length, 0)
+        Assert.True(Utility.SendEmail("client@example.com", "Reminder", "See you Monday."))
+        Assert.Equal(before + 1, IO.Directory.GetFiles(outbox).Length)
+    End Sub
+End Class

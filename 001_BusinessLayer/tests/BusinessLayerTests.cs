@@ -13,7 +13,7 @@ namespace BusinessLayer.Tests
             Db.Run("UPDATE tblMyCompanyInfo SET fldDocumentManageFoldersPath = @root, fldDocumentManageFoldersSelection = 3, fldDocManageFileType = 1", "@root", root);
             string name = "Budget" + Guid.NewGuid().ToString("N");
             ExcelDocument doc = new ExcelDocument(new Microsoft.Office.Interop.Excel.Application(), name);
-            doc.setClient = new Client { clientID = 7, clientName = "Acme: Inc." };
+            doc.setClient = new Client { clientID = 900007, clientName = "Acme: Inc." };
             doc.setYear = new Year { YearValue = 2026 };
             doc.setProject = new Project { projectID = 3, projectName = "Audit" };
             doc.setSubFolder = new SubFolder { subFolderID = 2, subFolderName = "Sheets" };
@@ -59,12 +59,12 @@ namespace BusinessLayer.Tests
         public void TimeOnAProjectIsRecordedWithItsRateAndCodeAndPushedToTheBudget()
         {
             Db.Run("UPDATE tblMyCompanyInfo SET fldPayPeriodID = 1, fldPeriodEndingWeekDay = 6, fldProjectBudgetUsesTimeCards = 1");
-            int project = NewProject(5);
+            int project = NewProject(900005);
             Db.Run("INSERT INTO tblProjectRates (fldProjectID, fldWorkCodeID, fldEmployeeID, fldStaffRate) VALUES (@p, 9, 1, 80)", "@p", project);
             Db.Run("UPDATE tblProject SET fldProjectInvoiceCodeID = 2 WHERE fldProjectID = @p", "@p", project);
             string note = Guid.NewGuid().ToString("N");
 
-            new TimeCard().Create(new Client { clientID = 5 }, new Project { projectID = project }, new WorkCode { workCodeID = 9 }, note,
+            new TimeCard().Create(new Client { clientID = 900005 }, new Project { projectID = project }, new WorkCode { workCodeID = 9 }, note,
                 new DateTime(2026, 3, 2, 9, 0, 59), new DateTime(2026, 3, 2, 10, 30, 10), new DateTime(2026, 3, 2), true);
 
             Assert.Equal(1.5, Convert.ToDouble(Card(note, "fldTimeCardTotalTime")));
@@ -82,8 +82,8 @@ namespace BusinessLayer.Tests
             Db.Run("INSERT INTO tblEmployeeBillingRates (fldBillingRateWorkCodeID, fldBillingRateEmployeeID, fldStaffRate) VALUES (41, 1, 55)");
             Db.Run("UPDATE tblEmployees SET fldEmployeeBurden = 30 WHERE fldEmployeeID = 1");
             string staff = Guid.NewGuid().ToString("N"), burden = Guid.NewGuid().ToString("N");
-            new TimeCard().Create(new Client { clientID = 5 }, new WorkCode { workCodeID = 41 }, staff, 2f, new DateTime(2026, 3, 2), false);
-            new TimeCard().Create(new Client { clientID = 5 }, new WorkCode { workCodeID = 42 }, burden, 2f, new DateTime(2026, 3, 2), true, 3, 77);
+            new TimeCard().Create(new Client { clientID = 900005 }, new WorkCode { workCodeID = 41 }, staff, 2f, new DateTime(2026, 3, 2), false);
+            new TimeCard().Create(new Client { clientID = 900005 }, new WorkCode { workCodeID = 42 }, burden, 2f, new DateTime(2026, 3, 2), true, 3, 77);
             Assert.Equal(55.0, Convert.ToDouble(Card(staff, "fldTimeCardBillableRate")));
             Assert.Equal(0.0, Convert.ToDouble(Card(staff, "fldTimeCardBillableTime")));
             Assert.Equal(4, Card(staff, "fldTimeCardInvoiceCodeID"));
@@ -105,7 +105,7 @@ namespace BusinessLayer.Tests
             Db.Run("UPDATE tblMyCompanyInfo SET fldPayPeriodID = @t, fldPeriodEndingWeekDay = @w, fldPayRollEndDate = @a, fldPeriod1stBegin = @f, fldPeriod2ndBegin = @s",
                 "@t", type, "@w", weekday, "@a", anchor == null ? (object)DBNull.Value : DateTime.Parse(anchor), "@f", first, "@s", second);
             string note = Guid.NewGuid().ToString("N");
-            new TimeCard().Create(new Client { clientID = 5 }, new WorkCode { workCodeID = 9 }, note, 1f, DateTime.Parse(date), true);
+            new TimeCard().Create(new Client { clientID = 900005 }, new WorkCode { workCodeID = 9 }, note, 1f, DateTime.Parse(date), true);
             Assert.Equal(DateTime.Parse(expected), Card(note, "fldTimeCardPayPeriod"));
         }
 

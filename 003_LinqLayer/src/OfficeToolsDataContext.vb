@@ -731,8 +731,8 @@ Partial Public Class tblContact
     Public Property fldSpeedDial As String
     <Column(Storage:="_fldSpouseID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldSpouseID As Integer?
-    <Column(Storage:="_fldState", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldState As String
+    <Column(Storage:="_fldState", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldState As Integer?
     <Column(Storage:="_fldStateBoardNumber", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldStateBoardNumber As String
     <Column(Storage:="_fldStateID", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _

@@ -10,7 +10,7 @@ Public Class TimeCardTests
         Dim note As String = Unique("Work")
         Using tm As New TimeCardManager(1, New Date(2026, 3, 4))
             Dim tc As TimeCard = tm.AddNew()
-            tc.ContactID = 5
+            tc.ContactID = 900005
             tc.WorkCodeID = 9
             tc.TimeCardDate = New Date(2026, 3, 4)
             tc.Note = note
@@ -39,7 +39,7 @@ Public Class TimeCardTests
 
     <Fact>
     Public Sub TheStaffRateComesFromTheProjectWorkCodeThenProjectThenStaffThenBurden()
-        Dim project As Integer = CInt(Db.Run("INSERT INTO tblProject (fldProjectContactID) VALUES (5); SELECT CONVERT(Int, SCOPE_IDENTITY())"))
+        Dim project As Integer = CInt(Db.Run("INSERT INTO tblProject (fldProjectContactID) VALUES (900005); SELECT CONVERT(Int, SCOPE_IDENTITY())"))
         Db.Run("UPDATE tblEmployees SET fldEmployeeBurden = 30 WHERE fldEmployeeID = 1")
         Dim wc As Integer = New Random().Next(1000, 1000000)
         Assert.Equal(30.0, Utility.FindStaffRate(wc, 1, project))

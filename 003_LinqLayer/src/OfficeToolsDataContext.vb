@@ -2501,14 +2501,12 @@ End Class
 
 <Table(Name:="dbo.tblTimeCardExpenses")> _
 Partial Public Class tblTimeCardExpense
-    <Column(Storage:="_fldTimeCardExpenseID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
-    Public Property fldTimeCardExpenseID As Integer
+    <Column(Storage:="_fldTCExpenseID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
+    Public Property fldTCExpenseID As Integer
     <Column(Storage:="_fldTCExpenseReimburse", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTCExpenseReimburse As Boolean?
     <Column(Storage:="_fldTCExpenseInvoiceCodeID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTCExpenseInvoiceCodeID As Integer?
-    <Column(Storage:="_fldTCExpenseID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldTCExpenseID As Integer?
     <Column(Storage:="_fldTCExpenseTimeCardID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTCExpenseTimeCardID As Integer?
     <Column(Storage:="_fldTCExpenseDesc", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
@@ -2523,8 +2521,8 @@ End Class
 
 <Table(Name:="dbo.tblTimeCardMileage")> _
 Partial Public Class tblTimeCardMileage
-    <Column(Storage:="_fldTimeCardMileageID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
-    Public Property fldTimeCardMileageID As Integer
+    <Column(Storage:="_fldTCMileageID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
+    Public Property fldTCMileageID As Integer
     <Column(Storage:="_fldTCMileageFlatRate", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTCMileageFlatRate As Double?
     <Column(Storage:="_fldTCMileageBillable", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
@@ -2533,8 +2531,6 @@ Partial Public Class tblTimeCardMileage
     Public Property fldTCMileageReimbursable As Boolean?
     <Column(Storage:="_fldTCMileageTimeCardID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTCMileageTimeCardID As Integer?
-    <Column(Storage:="_fldTCMileageID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldTCMileageID As Integer?
     <Column(Storage:="_fldTCMileageStart", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTCMileageStart As Integer?
     <Column(Storage:="_fldTCMileageStop", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
@@ -2591,10 +2587,8 @@ End Class
 
 <Table(Name:="dbo.valTblBusinessRelationships")> _
 Partial Public Class valTblBusinessRelationship
-    <Column(Storage:="_fldBusinessRelationshipID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
-    Public Property fldBusinessRelationshipID As Integer
-    <Column(Storage:="_fldBusinessRelationID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldBusinessRelationID As Integer?
+    <Column(Storage:="_fldBusinessRelationID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
+    Public Property fldBusinessRelationID As Integer
     <Column(Storage:="_fldBusinessRelationDesc", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldBusinessRelationDesc As String
     <Column(Storage:="_fldSortOrder", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
@@ -2607,10 +2601,8 @@ End Class
 
 <Table(Name:="dbo.valTblContactCustom1")> _
 Partial Public Class valTblContactCustom1
-    <Column(Storage:="_fldContactCustom1ID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
-    Public Property fldContactCustom1ID As Integer
-    <Column(Storage:="_fldCustomID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldCustomID As Integer?
+    <Column(Storage:="_fldCustomID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
+    Public Property fldCustomID As Integer
     <Column(Storage:="_fldCustomDescription", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCustomDescription As String
     <Column(Storage:="_fldCurrent", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
@@ -2619,12 +2611,10 @@ End Class
 
 <Table(Name:="dbo.valTblContactCustom2")> _
 Partial Public Class valTblContactCustom2
-    <Column(Storage:="_fldContactCustom2ID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
-    Public Property fldContactCustom2ID As Integer
+    <Column(Storage:="_fldCustomID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
+    Public Property fldCustomID As Integer
     <Column(Storage:="_fldCurrent", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCurrent As Boolean?
-    <Column(Storage:="_fldCustomID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldCustomID As Integer?
     <Column(Storage:="_fldCustomDescription", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCustomDescription As String
 End Class
@@ -2671,10 +2661,8 @@ End Class
 
 <Table(Name:="dbo.valTblGLAccounts")> _
 Partial Public Class valTblGLAccount
-    <Column(Storage:="_fldGLAccountID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
-    Public Property fldGLAccountID As Integer
-    <Column(Storage:="_fldGLID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldGLID As Integer?
+    <Column(Storage:="_fldGLID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
+    Public Property fldGLID As Integer
     <Column(Storage:="_fldGLDescription", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldGLDescription As String
     <Column(Storage:="_fldCurrent", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
@@ -2745,90 +2733,88 @@ End Class
 
 <Table(Name:="dbo.valTblProjectDescriptions")> _
 Partial Public Class valTblProjectDescription
-    <Column(Storage:="_fldProjectDescriptionID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
-    Public Property fldProjectDescriptionID As Integer
-    <Column(Storage:="_fldProjectDescThirdDueDateDays", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescThirdDueDateDays As Integer?
-    <Column(Storage:="_fldProjectDescEstimateCount", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescEstimateCount As Integer?
-    <Column(Storage:="_fldProjectDesc1stEstimateMonths", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDesc1stEstimateMonths As Integer?
-    <Column(Storage:="_fldProjectDesc1stEstimateDays", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDesc1stEstimateDays As Integer?
-    <Column(Storage:="_fldProjectDesc2ndEstimateMonths", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDesc2ndEstimateMonths As Integer?
-    <Column(Storage:="_fldProjectDesc2ndEstimateDays", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDesc2ndEstimateDays As Integer?
-    <Column(Storage:="_fldProjectDesc3rdEstimateMonths", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDesc3rdEstimateMonths As Integer?
-    <Column(Storage:="_fldProjectDesc3rdEstimateDays", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDesc3rdEstimateDays As Integer?
-    <Column(Storage:="_fldProjectDesc4thEstimateMonths", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDesc4thEstimateMonths As Integer?
-    <Column(Storage:="_fldProjectDesc4thEstimateDays", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDesc4thEstimateDays As Integer?
-    <Column(Storage:="_fldCurrent", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldCurrent As Boolean?
+    <Column(Storage:="_fldProjectDescID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
+    Public Property fldProjectDescID As Integer
+    <Column(Storage:="_fldProjectDescThirdDueDateDays", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDescThirdDueDateDays As Integer
+    <Column(Storage:="_fldProjectDescEstimateCount", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDescEstimateCount As Integer
+    <Column(Storage:="_fldProjectDesc1stEstimateMonths", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDesc1stEstimateMonths As Integer
+    <Column(Storage:="_fldProjectDesc1stEstimateDays", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDesc1stEstimateDays As Integer
+    <Column(Storage:="_fldProjectDesc2ndEstimateMonths", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDesc2ndEstimateMonths As Integer
+    <Column(Storage:="_fldProjectDesc2ndEstimateDays", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDesc2ndEstimateDays As Integer
+    <Column(Storage:="_fldProjectDesc3rdEstimateMonths", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDesc3rdEstimateMonths As Integer
+    <Column(Storage:="_fldProjectDesc3rdEstimateDays", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDesc3rdEstimateDays As Integer
+    <Column(Storage:="_fldProjectDesc4thEstimateMonths", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDesc4thEstimateMonths As Integer
+    <Column(Storage:="_fldProjectDesc4thEstimateDays", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDesc4thEstimateDays As Integer
+    <Column(Storage:="_fldCurrent", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldCurrent As Boolean
     <Column(Storage:="_fldKey", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldKey As String
-    <Column(Storage:="_fldUseFYE", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldUseFYE As Boolean?
-    <Column(Storage:="_fldSkipDaysOff", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldSkipDaysOff As Integer?
-    <Column(Storage:="_fldTaxYearFlag", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldTaxYearFlag As Boolean?
-    <Column(Storage:="_fldUseOffsets", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldUseOffsets As Boolean?
-    <Column(Storage:="_fldProjectDescID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescID As Integer?
-    <Column(Storage:="_fldProjectUseStatusGroups", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectUseStatusGroups As Boolean?
-    <Column(Storage:="_fldProjectEnforceStatusOrder", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectEnforceStatusOrder As Boolean?
-    <Column(Storage:="_fldProjectAllowMultipleStatuses", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectAllowMultipleStatuses As Boolean?
-    <Column(Storage:="_fldProjectCreateStatusGroups", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectCreateStatusGroups As Boolean?
-    <Column(Storage:="_fldProjectDefaultStatusID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDefaultStatusID As Integer?
-    <Column(Storage:="_fldProjectStatusOptionsSource", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectStatusOptionsSource As Integer?
-    <Column(Storage:="_fldDefaultBudgetHours", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldDefaultBudgetHours As Integer?
-    <Column(Storage:="_fldDefaultBudgetDollars", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldDefaultBudgetDollars As Double?
-    <Column(Storage:="_fldDefaultBudgetFee", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldDefaultBudgetFee As Double?
+    <Column(Storage:="_fldUseFYE", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldUseFYE As Boolean
+    <Column(Storage:="_fldSkipDaysOff", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldSkipDaysOff As Integer
+    <Column(Storage:="_fldTaxYearFlag", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldTaxYearFlag As Boolean
+    <Column(Storage:="_fldUseOffsets", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldUseOffsets As Boolean
+    <Column(Storage:="_fldProjectUseStatusGroups", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectUseStatusGroups As Boolean
+    <Column(Storage:="_fldProjectEnforceStatusOrder", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectEnforceStatusOrder As Boolean
+    <Column(Storage:="_fldProjectAllowMultipleStatuses", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectAllowMultipleStatuses As Boolean
+    <Column(Storage:="_fldProjectCreateStatusGroups", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectCreateStatusGroups As Boolean
+    <Column(Storage:="_fldProjectDefaultStatusID", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDefaultStatusID As Integer
+    <Column(Storage:="_fldProjectStatusOptionsSource", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectStatusOptionsSource As Integer
+    <Column(Storage:="_fldDefaultBudgetHours", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldDefaultBudgetHours As Integer
+    <Column(Storage:="_fldDefaultBudgetDollars", DbType:="Float NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldDefaultBudgetDollars As Double
+    <Column(Storage:="_fldDefaultBudgetFee", DbType:="Float NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldDefaultBudgetFee As Double
     <Column(Storage:="_fldProjectDescription", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldProjectDescription As String
-    <Column(Storage:="_fldDefaultWorkCodeID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldDefaultWorkCodeID As Integer?
-    <Column(Storage:="_fldAutoFillStatusBegin", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldAutoFillStatusBegin As Boolean?
+    <Column(Storage:="_fldDefaultWorkCodeID", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldDefaultWorkCodeID As Integer
+    <Column(Storage:="_fldAutoFillStatusBegin", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldAutoFillStatusBegin As Boolean
     <Column(Storage:="_fldBillingDesc", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldBillingDesc As String
-    <Column(Storage:="_fldUseProjectBilling", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldUseProjectBilling As Boolean?
+    <Column(Storage:="_fldUseProjectBilling", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldUseProjectBilling As Boolean
     <Column(Storage:="_fldQBListID", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldQBListID As String
     <Column(Storage:="_fldQBErrorDescription", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldQBErrorDescription As String
-    <Column(Storage:="_fldQBDirty", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldQBDirty As Boolean?
-    <Column(Storage:="_fldProjectDescType", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescType As Integer?
-    <Column(Storage:="_fldProjectDescDueDateCount", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescDueDateCount As Integer?
-    <Column(Storage:="_fldProjectDescFirstDueDateMonths", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescFirstDueDateMonths As Double?
-    <Column(Storage:="_fldProjectDescFirstDueDateDays", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescFirstDueDateDays As Integer?
-    <Column(Storage:="_fldProjectDescSecondDueDateMonths", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescSecondDueDateMonths As Double?
-    <Column(Storage:="_fldProjectDescSecondDueDateDays", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescSecondDueDateDays As Integer?
-    <Column(Storage:="_fldProjectDescThirdDueDateMonths", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectDescThirdDueDateMonths As Double?
+    <Column(Storage:="_fldQBDirty", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldQBDirty As Boolean
+    <Column(Storage:="_fldProjectDescType", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDescType As Integer
+    <Column(Storage:="_fldProjectDescDueDateCount", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDescDueDateCount As Integer
+    <Column(Storage:="_fldProjectDescFirstDueDateMonths", DbType:="Float NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDescFirstDueDateMonths As Double
+    <Column(Storage:="_fldProjectDescFirstDueDateDays", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDescFirstDueDateDays As Integer
+    <Column(Storage:="_fldProjectDescSecondDueDateMonths", DbType:="Float NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDescSecondDueDateMonths As Double
+    <Column(Storage:="_fldProjectDescSecondDueDateDays", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDescSecondDueDateDays As Integer
+    <Column(Storage:="_fldProjectDescThirdDueDateMonths", DbType:="Float NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectDescThirdDueDateMonths As Double
     <Column(Storage:="_lngReoccurValue", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property lngReoccurValue As Integer?
     <Column(Storage:="_bolTaxProject", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
@@ -2925,10 +2911,8 @@ End Class
 
 <Table(Name:="dbo.valtblContactCustom5")> _
 Partial Public Class valtblContactCustom5
-    <Column(Storage:="_fldContactCustom5ID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
-    Public Property fldContactCustom5ID As Integer
-    <Column(Storage:="_fldCustomID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldCustomID As Integer?
+    <Column(Storage:="_fldCustomID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
+    Public Property fldCustomID As Integer
     <Column(Storage:="_fldCustomDescription", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCustomDescription As String
     <Column(Storage:="_fldCurrent", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _

@@ -136,7 +136,7 @@ Public Class ProjectManager
     ''' </summary>
     Public Sub GetProjectDates(ByVal thisProject As Project)
         Dim projectDescriptionManager As New ProjectDescriptionManager(thisProject.DescriptionID)
-        Dim projectDescription As New ProjectDescription()
+        Dim projectDescription As ProjectDescription = If(projectDescriptionManager.Count > 0, projectDescriptionManager(0), New ProjectDescription())
         Dim holidayManager As New HolidayManager()
         If projectDescription.UseFYE = False Then
             ' The year part here does not matter. The basis date uses only the month and day,

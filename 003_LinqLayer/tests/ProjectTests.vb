@@ -32,6 +32,20 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub ProjectDatesFollowTheDescriptionsOffsetsAndSkipDaysOff()
+        Dim descID As Integer = CInt(Db.Run("INSERT INTO valtblProjectDescriptions (fldProjectDescription, fldUseOffsets, fldProjectDescDueDateCount, fldProjectDescFirstDueDateMonths, fldProjectDescFirstDueDateDays, fldTaxYearFlag, fldUseFYE, fldSkipDaysOff) VALUES ('1040', 1, 1, 3, 18, 1, 0, 1); SELECT CONVERT(Int, SCOPE_IDENTITY())"))
+        Using pm As New ProjectManager()
+            Dim p As Project = pm.Create()
+            p.Year = 2025
+            p.DescriptionID = descID
+            pm.GetProjectDates(p)
+            ' 1/1/2026 plus 3 months and 17 days is Saturday 4/18, moved to Monday.
+            Assert.Equal(New Date(2026, 4, 20), p.DueDate)
+            Assert.Equal(Utility.NullDate, p.FirstExtentionDueDate)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DueDatesOnADayOffMoveByTheDescriptionsRule()
         Dim h As New HolidayManager()
         Assert.Equal(New Date(2026, 3, 9), h.SkipDaysOff(New Date(2026, 3, 7), 1))

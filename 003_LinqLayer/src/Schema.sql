@@ -109,9 +109,9 @@ INSERT INTO valtblStates ([State\Province]) VALUES ('AL'), ('AK'), ('AZ'), ('AR'
 GO
 INSERT INTO tblDBVersion (fldVersion, fldNumFldsAdded, fldNumTblsAdded, fldNumValsAdded, fldNumQuerAdded, fldNumKeysAdded, fldDate) VALUES (1.0, 0, 0, 0, 0, 0, '2026-01-01')
 GO
-INSERT INTO tblMyCompanyInfo (fldCompanyName, fldAddressLine1, fldCity, fldState, fldZip, fldVoicePhone1, fldPayPeriodID, fldPeriodEndingWeekDay, fldEmailSendType, fldDocumentManageFoldersPath) VALUES ('My Company', '1 Main Street', 'Springfield', 'IL', '62701', '555-0100', 1, 6, 0, 'Documents/')
+INSERT INTO tblMyCompanyInfo (fldLateChargeIntervalUnits, fldDocumentAutoCreateFolders, fldCompanyName, fldAddressLine1, fldCity, fldState, fldZip, fldVoicePhone1, fldPayPeriodID, fldPeriodEndingWeekDay, fldEmailSendType, fldDocumentManageFoldersPath) VALUES (0, 0, 'My Company', '1 Main Street', 'Springfield', 'IL', '62701', '555-0100', 1, 6, 0, 'Documents/')
 GO
 INSERT INTO tblMyCompanyInfo2 (fldCompanyID, fldInvoiceDefaultIncludeExpenseNotes) VALUES (1, 0)
 GO
-INSERT INTO tblEmployees (fldFirstName, fldLastName) VALUES ('Office', 'Manager')
+INSERT INTO tblEmployees (fldFirstName, fldLastName, fldCompanyID) VALUES ('Office', 'Manager', 1)
 GO

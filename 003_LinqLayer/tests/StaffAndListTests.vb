@@ -1,0 +1,92 @@
+Imports System.Drawing
+Imports System.IO
+
+Public Class StaffAndListTests
+    <Fact>
+    Public Sub StaffAreSavedAndGetASignatureImageFile()
+        Using em As New EmployeeManager(1)
+            Dim emp As Employee = em.GetEmployee(1)
+            emp.SignatureText = "Managing Partner"
+            em.Save(emp)
+            Using signature As Image = emp.CreateEmployeeSignature()
+                Assert.True(signature.Width > 1)
+            End Using
+            emp.FormLetterSignature = New Bitmap(40, 20)
+            Assert.True(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Images", emp.FullName & ".png")))
+        End Using
+        Assert.Equal("Managing Partner", Db.Run("SELECT fldSignatureText FROM tblEmployees WHERE fldEmployeeID = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub TheCompanyRecordIsReadFromTheCompanyRow()
+        Using mc As New MyCompany()
+            Assert.Equal("My Company", mc.MyCompany1.CompanyName)
+            Assert.Equal("1 Main Street", mc.MyCompany1.AddressLine1)
+        End Using
+        Using mc As New MyCompany(12345)
+            Assert.Equal("My Company", mc.MyCompany1.CompanyName)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AWorkCodeInUseCannotBeDeletedAndAFreeOneIs()
+        Dim used, free As Integer
+        Using wm As New WorkCodeManager()
+            Dim a As WorkCode = wm.AddNew()
+            a.Description = Unique("Audit")
+            a.Current = True
+            Dim b As WorkCode = wm.AddNew()
+            b.Description = Unique("Spare")
+            b.Current = True
+            wm.Save()
+            used = a.WorkCodeID
+            free = b.WorkCodeID
+        End Using
+        Db.Run("INSERT INTO tblTimeCard (fldTimeCardContactID, fldTimeCardWorkCodeID) VALUES (900005, @w)", "@w", used)
+        Using wm As New WorkCodeManager()
+            Assert.False(wm.First(Function(w) w.WorkCodeID = used).CanBeDeleted)
+            Dim spare As WorkCode = wm.First(Function(w) w.WorkCodeID = free)
+            Assert.True(spare.CanBeDeleted)
+            wm.Delete(spare)
+        End Using
+        Assert.Equal(0, Db.Run("SELECT COUNT(*) FROM valTblWorkCodes WHERE fldWorkCodeID = @w", "@w", free))
+    End Sub
+
+    <Fact>
+    Public Sub NotesAreSavedForTheirContact()
+        Dim contactID As Integer = CInt(Db.Run("INSERT INTO tblContacts (fldCompanyName) VALUES (@n); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@n", Unique("Noted")))
+        Using nm As New NoteManager(contactID)
+            Dim n As Note = nm.AddNew()
+            n.ContactID = contactID
+            n.Subject = "Called about extension"
+            n.NoteDate = Date.Today
+            nm.Save(n)
+        End Using
+        Using nm As New NoteManager(contactID)
+            Assert.Equal("Called about extension", nm.Single().Subject)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ANewDocumentIsMovedIntoTheClientsFolderAndRecorded()
+        Dim root As String = Path.Combine(Path.GetTempPath(), "dms" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(root)
+        Db.Run("UPDATE tblMyCompanyInfo SET fldDocumentManageFoldersPath = @r", "@r", root)
+        Dim name As String = Unique("Client")
+        Dim contactID As Integer = CInt(Db.Run("INSERT INTO tblContacts (fldCompanyName) VALUES (@n); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@n", name))
+        Dim source As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+        File.WriteAllText(source, "engagement letter")
+        Using dm As New NewDocumentManager()
+            Dim d As Document = dm.AddNew()
+            d.ContactID = contactID
+            d.FileName = "letter.txt"
+            d.FileExtension = ".txt"
+            d.DocumentPath = source
+            dm.SaveToDocManagement(d)
+        End Using
+        Dim moved As String = Path.Combine(root, name, "letter.txt")
+        Assert.True(File.Exists(moved))
+        Assert.False(File.Exists(source))
+        Assert.Equal(1, Db.Run("SELECT COUNT(*) FROM tblDocuments WHERE fldDocumentCompanyID = @c", "@c", contactID))
+    End Sub
+End Class

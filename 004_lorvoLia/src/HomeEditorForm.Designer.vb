@@ -135,7 +135,7 @@ Partial Class HomeEditorForm
         Me.CheckBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.CheckBox1.AutoSize = True
         Me.CheckBox1.BackColor = System.Drawing.Color.Transparent
-        Me.CheckBox1.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.FormLetterManagerBindingSource, "UseStaffSignatures", True))
+        Me.CheckBox1.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.FormLetterManagerBindingSource, "UseStaffSignatures", True))
         Me.CheckBox1.Enabled = False
         Me.CheckBox1.Location = New System.Drawing.Point(398, 506)
         Me.CheckBox1.Name = "CheckBox1"
@@ -149,7 +149,7 @@ Partial Class HomeEditorForm
         Me.CheckBox2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.CheckBox2.AutoSize = True
         Me.CheckBox2.BackColor = System.Drawing.Color.Transparent
-        Me.CheckBox2.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.FormLetterManagerBindingSource, "PrintOnLetterhead", True))
+        Me.CheckBox2.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.FormLetterManagerBindingSource, "PrintOnLetterhead", True))
         Me.CheckBox2.Enabled = False
         Me.CheckBox2.Location = New System.Drawing.Point(398, 532)
         Me.CheckBox2.Name = "CheckBox2"
@@ -163,7 +163,7 @@ Partial Class HomeEditorForm
         Me.CheckBox3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.CheckBox3.AutoSize = True
         Me.CheckBox3.BackColor = System.Drawing.Color.Transparent
-        Me.CheckBox3.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.FormLetterManagerBindingSource, "UseLetterheadGraphic", True))
+        Me.CheckBox3.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.FormLetterManagerBindingSource, "UseLetterheadGraphic", True))
         Me.CheckBox3.Enabled = False
         Me.CheckBox3.Location = New System.Drawing.Point(398, 558)
         Me.CheckBox3.Name = "CheckBox3"

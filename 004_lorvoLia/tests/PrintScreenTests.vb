@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.IO
 
 Public Class PrintScreenTests
-    Private Shared Function Run(ByVal sql As String, ByVal ParamArray nameValuePairs() As Object) As Object
+    Friend Shared Function Run(ByVal sql As String, ByVal ParamArray nameValuePairs() As Object) As Object
         Using conn As New SqlConnection("Data Source=localhost;Initial Catalog=OfficeToolsPro;User ID=sa;Password=sa")
             Using cmd As New SqlCommand(sql, conn)
                 For i As Integer = 0 To nameValuePairs.Length - 2 Step 2

@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports System.Windows.Forms
 
 Public Class PrintScreenTests
     Friend Shared Function Run(ByVal sql As String, ByVal ParamArray nameValuePairs() As Object) As Object
@@ -72,6 +73,24 @@ Public Class PrintScreenTests
             Assert.Contains("Dear " & name & ", see you on " & day.ToShortDateString() & ": Bring W-2 forms", text)
             Assert.Contains("Appointment: " & day.ToLongDateString(), text)
             Assert.Contains("Page 1 of 1", text)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub TheProjectScreenPrintsTheLetterForTheCompanysProject()
+        Dim name As String = "Proj " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim contactID As Integer = NewContact(name)
+        Run("INSERT INTO tblProject (fldProjectContactID, fldProjectYear, fldProjectCompleted) VALUES (@c, 2025, 0)", "@c", contactID)
+        Dim title As String = "Engagement " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        NewLetter(3, title, "Your <<ProjectYear>> return, <<ProjectClient>>.")
+        Using screen As New PrintProjectFormLetters()
+            screen.Show()
+            For Each filter As ComboBox In {screen.cboStatusStaff, screen.cboStatus, screen.cboProjectStaff, screen.cboYear, screen.cboProject, screen.cboEntityType, screen.cboContactType}
+                filter.SelectedIndex = -1
+            Next
+            screen.cboCompanyName.SelectedValue = contactID
+            screen.cboFormLetter.SelectedIndex = screen.cboFormLetter.Items.Cast(Of LinqLayer.FormLetter)().ToList().FindIndex(Function(l) l.Title = title)
+            screen.optStandardLetter.Checked = True
+            Assert.Contains("Your 2025 return, " & name & ".", Printed(Sub() screen.cmdPrint.PerformClick()))
         End Using
     End Sub
 End Class

@@ -59,4 +59,17 @@ Public Class InvoiceTests
         Assert.True(Utility.SendEmail("client@example.com", "Reminder", "See you Monday."))
         Assert.Equal(before + 1, IO.Directory.GetFiles(outbox).Length)
     End Sub
+    <Fact>
+    Public Sub ExpensesAreLoadedByTimeCardAndByInvoice()
+        Dim contactID As Integer = NewContactID()
+        Dim invoiceID As Integer = CInt(Db.Run("INSERT INTO tblInvoice (fldInvoiceContactID) VALUES (@c); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@c", contactID))
+        Dim card As Integer = CInt(Db.Run("INSERT INTO tblTimeCard (fldTimeCardContactID, fldTimeCardInvoiceID, fldTimeCardExpense) VALUES (@c, @i, 1); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@c", contactID, "@i", invoiceID))
+        Db.Run("INSERT INTO tblTimeCardExpenses (fldTCExpenseTimeCardID, fldTCExpenseDesc, fldTCExpenseAmount) VALUES (@t, 'Filing fee', 35.5)", "@t", card)
+        Using em As New ExpenseLineItemManager(card, ExpenseLineItemManager.ItemIDType.TimeCard)
+            Assert.Equal("Filing fee", em.Single().Description)
+        End Using
+        Using em As New ExpenseLineItemManager(invoiceID, ExpenseLineItemManager.ItemIDType.Invoice)
+            Assert.Equal(35.5D, em.Single().Amount)
+        End Using
+    End Sub
 End Class

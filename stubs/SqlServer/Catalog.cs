@@ -374,7 +374,7 @@ namespace SqlServerStandIn
             string inner = at >= 0 ? m.Substring(at + 1).TrimEnd('.', '\'') : m;
             var table = Regex.Match(inner, @"no such table: (\S+)");
             if (table.Success) return new SqlError { Number = 208, Message = $"Invalid object name '{table.Groups[1].Value}'." };
-            var column = Regex.Match(inner, @"no such column: (\S+)");
+            var column = Regex.Match(inner, @"(?:no such column:|has no column named) (\S+)");
             if (column.Success) return new SqlError { Number = 207, Message = $"Invalid column name '{column.Groups[1].Value.Split('.').Last()}'." };
             if (inner.Contains("UNIQUE constraint failed")) return new SqlError { Number = 2627, Message = "Violation of UNIQUE KEY constraint. Cannot insert duplicate key. " + inner };
             var notNull = Regex.Match(inner, @"NOT NULL constraint failed: (\S+)");

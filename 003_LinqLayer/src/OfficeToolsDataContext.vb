@@ -913,6 +913,8 @@ Partial Public Class tblContact
     Public Property IsPrivate As Boolean?
     <Column(Storage:="_UniqueID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property UniqueID As Integer?
+    <Column(Storage:="_fldInvoicePrintExpense", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldInvoicePrintExpense As Boolean?
 End Class
 
 <Table(Name:="dbo.tblCurrentEvents")> _

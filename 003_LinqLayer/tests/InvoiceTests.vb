@@ -72,4 +72,21 @@ Public Class InvoiceTests
             Assert.Equal(35.5D, em.Single().Amount)
         End Using
     End Sub
+    <Fact>
+    Public Sub InvoiceSettingsComeFromTheContactTheCompanyOrTheInvoice()
+        Dim contactID As Integer = NewContactID()
+        Db.Run("UPDATE tblContacts SET fldInvoiceDefaultPrintAging = 1, fldInvoiceDefaultPrintHours = 0 WHERE fldContactID = @c", "@c", contactID)
+        Dim settings As New InvoiceSettings()
+        settings.GetDefaultSettingsForContact(contactID)
+        Assert.True(settings.PrintAging)
+        Assert.False(settings.PrintHours)
+        Db.Run("UPDATE tblMyCompanyInfo SET fldInvoiceDefaultPrintHours = 1, fldInvoiceDefaultPrintAging = 0")
+        settings.GetMyCompanyDefaultSettings()
+        Assert.True(settings.PrintHours)
+        Assert.False(settings.PrintAging)
+        Dim invoiceID As Integer = CInt(Db.Run("INSERT INTO tblInvoice (fldInvoiceContactID, fldInvoicePrintAging, fldInvoiceDefaultPrintHours) VALUES (@c, 1, 0); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@c", contactID))
+        settings.GetSettingsForInvoice(invoiceID)
+        Assert.True(settings.PrintAging)
+        Assert.False(settings.PrintHours)
+    End Sub
 End Class

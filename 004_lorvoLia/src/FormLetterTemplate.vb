@@ -350,7 +350,7 @@ Public Class FormLetterTemplate
         If MyAddress2 <> "" Then
           str &= vbNewLine & MyAddress2
         End If
-        If PrintAddrLine2OnSecondLine Then
+        If PrintCityStZipInAddress Then
           str &= vbNewLine & MyCityStZipString
         End If
       Else
@@ -379,7 +379,7 @@ Public Class FormLetterTemplate
         If Address2 <> "" Then
           str &= vbNewLine & Address2
         End If
-        If PrintAddrLine2OnSecondLine Then
+        If PrintCityStZipInAddress Then
           str &= vbNewLine & CityStZipString
         End If
       Else

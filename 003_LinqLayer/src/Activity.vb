@@ -160,7 +160,7 @@ Public Class Activity
         Set(ByVal value As Date)
             'the column must not allow null values, so set default date of 1/1/2100
             'if popup is on
-            If PopupOn Then ActivityTable.fldReminderDate = GetReminderDate(EventDate, PopupValue, PopupUnit)
+            If PopupOn Then ActivityTable.fldReminderDate = GetReminderDate(EventDate, PopupUnit, PopupValue)
         End Set
     End Property
 
@@ -172,7 +172,7 @@ Public Class Activity
         Set(ByVal value As Date)
             'the column must not allow null values, so set default date of 1/1/2100
             'if Activity List is on
-            If ActivityListOn = True Then ActivityTable.fldActivityListDate = GetReminderDate(EventDate, ActivityListValue, ActivityListUnit)
+            If ActivityListOn = True Then ActivityTable.fldActivityListDate = GetReminderDate(EventDate, ActivityListUnit, ActivityListValue)
         End Set
     End Property
 

@@ -209,7 +209,7 @@ Public Class AvailabilityManager
         Next
     End Sub
 
-    Sub New(EmployeeID)
+    Sub New(EmployeeID As Integer)
         ' Filters on entity type 2, which is Client in enEntityType, while the (Integer, Date)
         ' overload uses 1, Staff.
         For Each avail In From x In db.tblAvailabilities Where x.fldEntityTypeID = 2 And x.fldEntityID = EmployeeID Select x

@@ -268,7 +268,7 @@ Public Class ContactName
     ''' </summary>
     Public Function AltsContainString(ByVal SearchString As String) As Boolean
         Dim results = From alt In Me.AltContacts
-                      Where alt.FirstName.ToLower.Contains(SearchString.ToLower) Or alt.LastName.ToLower.Contains(SearchString.ToLower) Or ((Utility.StripNumber(alt.HomePhone) <> "") And Utility.StripNumber(alt.HomePhone).Contains(Utility.StripNumber(SearchString))) Or ((Utility.StripNumber(alt.WorkPhone) <> "") And Utility.StripNumber(alt.WorkPhone).Contains(Utility.StripNumber(SearchString))) Or ((Utility.StripNumber(alt.Mobile) <> "") And Utility.StripNumber(alt.Mobile).Contains(Utility.StripNumber(SearchString)))
+                      Where alt.FirstName.ToLower.Contains(SearchString.ToLower) Or alt.LastName.ToLower.Contains(SearchString.ToLower) Or ((Utility.StripNumber(SearchString) <> "") And Utility.StripNumber(alt.HomePhone).Contains(Utility.StripNumber(SearchString))) Or ((Utility.StripNumber(SearchString) <> "") And Utility.StripNumber(alt.WorkPhone).Contains(Utility.StripNumber(SearchString))) Or ((Utility.StripNumber(SearchString) <> "") And Utility.StripNumber(alt.Mobile).Contains(Utility.StripNumber(SearchString)))
         If results.Count > 0 Then
             Return True
         Else
@@ -281,7 +281,7 @@ Public Class ContactName
     ''' </summary>
     Public Function DepContainString(ByVal SearchString As String) As Boolean
         Dim results = From dep In Me.Dependants
-                      Where dep.FirstName.ToLower.Contains(SearchString.ToLower) Or dep.LastName.ToLower.Contains(SearchString.ToLower) Or ((Utility.StripNumber(dep.HomePhone) <> "") And Utility.StripNumber(dep.HomePhone).Contains(Utility.StripNumber(SearchString))) Or ((Utility.StripNumber(dep.WorkPhone) <> "") And Utility.StripNumber(dep.WorkPhone).Contains(Utility.StripNumber(SearchString))) Or ((Utility.StripNumber(dep.MobileNumber) <> "") And Utility.StripNumber(dep.MobileNumber).Contains(Utility.StripNumber(SearchString)))
+                      Where dep.FirstName.ToLower.Contains(SearchString.ToLower) Or dep.LastName.ToLower.Contains(SearchString.ToLower) Or ((Utility.StripNumber(SearchString) <> "") And Utility.StripNumber(dep.HomePhone).Contains(Utility.StripNumber(SearchString))) Or ((Utility.StripNumber(SearchString) <> "") And Utility.StripNumber(dep.WorkPhone).Contains(Utility.StripNumber(SearchString))) Or ((Utility.StripNumber(SearchString) <> "") And Utility.StripNumber(dep.MobileNumber).Contains(Utility.StripNumber(SearchString)))
         If results.Count > 0 Then
             Return True
         Else

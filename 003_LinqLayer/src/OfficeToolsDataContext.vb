@@ -293,7 +293,7 @@ Partial Public Class tblAltContact
     Public Property fldMobile As String
     <Column(Storage:="_fldEmailAddress", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldEmailAddress As String
-    <Column(Storage:="_fldNotes", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldNotes", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldNotes As String
     <Column(Storage:="_fldAddressLine1", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldAddressLine1 As String
@@ -401,8 +401,8 @@ Partial Public Class tblCall
     Public Property fldCallID As Integer
     <Column(Storage:="_fldPriority", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldPriority As Integer?
-    <Column(Storage:="_fldCompleted", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldCompleted As Boolean?
+    <Column(Storage:="_fldCompleted", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldCompleted As Boolean
     <Column(Storage:="_fldDateCompleted", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldDateCompleted As Date?
     <Column(Storage:="_fldCompletedStaffID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
@@ -427,7 +427,7 @@ Partial Public Class tblCall
     Public Property fldSubject As String
     <Column(Storage:="_fldCallFrom", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCallFrom As String
-    <Column(Storage:="_fldNotes", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldNotes", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldNotes As String
     <Column(Storage:="_fldCreatedDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCreatedDate As Date?
@@ -651,7 +651,7 @@ Partial Public Class tblContact
     Public Property fldModifiedDate As Date?
     <Column(Storage:="_fldNetworkServices", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldNetworkServices As Boolean?
-    <Column(Storage:="_fldNotes", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldNotes", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldNotes As String
     <Column(Storage:="_fldOccupation", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldOccupation As String
@@ -965,7 +965,7 @@ Partial Public Class tblCurrentEvent
     Public Property fldTime As Date?
     <Column(Storage:="_fldDesc", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldDesc As String
-    <Column(Storage:="_fldEventNotes", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldEventNotes", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldEventNotes As String
     <Column(Storage:="_fldID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldID As Integer?
@@ -977,7 +977,7 @@ Partial Public Class tblDocument
     Public Property fldDocumentID As Integer
     <Column(Storage:="_fldDocumentCompanyID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldDocumentCompanyID As Integer?
-    <Column(Storage:="_fldDocumentNote", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldDocumentNote", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldDocumentNote As String
     <Column(Storage:="_fldDocumentProjectID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldDocumentProjectID As Integer?
@@ -1025,7 +1025,7 @@ End Class
 Partial Public Class tblDocumentReview
     <Column(Storage:="_fldDocumentReviewID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
     Public Property fldDocumentReviewID As Integer
-    <Column(Storage:="_fldNotes", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldNotes", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldNotes As String
     <Column(Storage:="_fldCompleted", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCompleted As Boolean?
@@ -1289,7 +1289,7 @@ Partial Public Class tblEmployee
     Public Property fldSocialSecurityNum As String
     <Column(Storage:="_fldBirthdate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldBirthdate As Date?
-    <Column(Storage:="_fldEmployeeNotes", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldEmployeeNotes", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldEmployeeNotes As String
     <Column(Storage:="_fldEmployeeHireDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldEmployeeHireDate As Date?
@@ -1353,7 +1353,7 @@ Partial Public Class tblEmployee
     Public Property fldSignatureGraphic As Global.System.Data.Linq.Binary
     <Column(Storage:="_fldAdmin", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldAdmin As Boolean?
-    <Column(Storage:="_fldSignatureText", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldSignatureText", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldSignatureText As String
     <Column(Storage:="_fldDefaultTab", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldDefaultTab As Integer?
@@ -1499,7 +1499,7 @@ Partial Public Class tblFormLetter
     Public Property fldFormLetterFontSize As Integer?
     <Column(Storage:="_fldFormLetterFontType", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldFormLetterFontType As String
-    <Column(Storage:="_fldFormLetterSignature", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldFormLetterSignature", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldFormLetterSignature As String
     <Column(Storage:="_fldFormLetterPrintOnLetterhead", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldFormLetterPrintOnLetterhead As Boolean?
@@ -1511,7 +1511,7 @@ Partial Public Class tblFormLetter
     Public Property fldFormLetterUseStaffSignatures As Boolean?
     <Column(Storage:="_fldFormLetterTitle", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldFormLetterTitle As String
-    <Column(Storage:="_fldFormLetterBody", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldFormLetterBody", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldFormLetterBody As String
     <Column(Storage:="_fldFormLetterClosing", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldFormLetterClosing As String
@@ -1893,7 +1893,7 @@ Partial Public Class tblNote
     Public Property fldContactID As Integer?
     <Column(Storage:="_fldNoteSubject", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldNoteSubject As String
-    <Column(Storage:="_fldNoteMemo", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldNoteMemo", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldNoteMemo As String
     <Column(Storage:="_fldNoteTime", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldNoteTime As Date?
@@ -1933,7 +1933,7 @@ Partial Public Class tblPayment
     Public Property fldPaymentTypeID As Integer?
     <Column(Storage:="_fldPaymentDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldPaymentDate As Date?
-    <Column(Storage:="_fldPaymentNote", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldPaymentNote", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldPaymentNote As String
 End Class
 
@@ -2091,9 +2091,9 @@ Partial Public Class tblProject
     Public Property fldActivityListDeliveryYellowAlert As Integer?
     <Column(Storage:="_fldActivityListDeliveryRedAlert", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldActivityListDeliveryRedAlert As Integer?
-    <Column(Storage:="_fldProjectCompleted", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjectCompleted As Boolean?
-    <Column(Storage:="_fldProjectNote", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldProjectCompleted", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldProjectCompleted As Boolean
+    <Column(Storage:="_fldProjectNote", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldProjectNote As String
     <Column(Storage:="_fldTrackEstimate1", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTrackEstimate1 As Boolean?
@@ -2163,7 +2163,7 @@ Partial Public Class tblProjectNote
     Public Property fldProjectNoteID As Integer
     <Column(Storage:="_fldProjectNoteProjectID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldProjectNoteProjectID As Integer?
-    <Column(Storage:="_fldProjectNoteText", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldProjectNoteText", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldProjectNoteText As String
     <Column(Storage:="_fldProjectNotePrint", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldProjectNotePrint As Boolean?
@@ -2195,7 +2195,7 @@ End Class
 Partial Public Class tblProjectStatus
     <Column(Storage:="_fldStatusID", AutoSync:=AutoSync.OnInsert, DbType:="Int NOT NULL IDENTITY", IsPrimaryKey:=True, IsDbGenerated:=True)> _
     Public Property fldStatusID As Integer
-    <Column(Storage:="_fldStatusNote", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldStatusNote", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldStatusNote As String
     <Column(Storage:="_fldProjectID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldProjectID As Integer?
@@ -2245,19 +2245,19 @@ Partial Public Class tblSchedule
     Public Property fldScheduleDate As Date?
     <Column(Storage:="_fldScheduleTime", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldScheduleTime As Date?
-    <Column(Storage:="_fldScheduleNotes", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldScheduleNotes", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldScheduleNotes As String
     <Column(Storage:="_fldScheduleDuration", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldScheduleDuration As String
-    <Column(Storage:="_fldScheduleCompleted", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldScheduleCompleted As Boolean?
+    <Column(Storage:="_fldScheduleCompleted", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldScheduleCompleted As Boolean
     <Column(Storage:="_fldScheduleReminderOn", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldScheduleReminderOn As Boolean?
     <Column(Storage:="_fldScheduleReminderUnit", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldScheduleReminderUnit As Integer?
     <Column(Storage:="_fldScheduleReminderValue", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldScheduleReminderValue As Integer?
-    <Column(Storage:="_fldScheduleResults", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldScheduleResults", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldScheduleResults As String
     <Column(Storage:="_fldScheduleCompletedDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldScheduleCompletedDate As Date?
@@ -2423,7 +2423,7 @@ Partial Public Class tblTimeCard
     Public Property fldTimeCardEndTime As Date?
     <Column(Storage:="_fldTimeCardDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTimeCardDate As Date?
-    <Column(Storage:="_fldTimeCardNote", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldTimeCardNote", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTimeCardNote As String
     <Column(Storage:="_fldTimeCardBillableTime", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTimeCardBillableTime As Double?
@@ -2435,8 +2435,8 @@ Partial Public Class tblTimeCard
     Public Property fldTimeCardReconciled As Boolean?
     <Column(Storage:="_fldTimeCardInvoiceCodeID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTimeCardInvoiceCodeID As Integer?
-    <Column(Storage:="_fldTimeCardInvoiced", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldTimeCardInvoiced As Boolean?
+    <Column(Storage:="_fldTimeCardInvoiced", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldTimeCardInvoiced As Boolean
     <Column(Storage:="_fldTimeCardMarkUpHrs", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldTimeCardMarkUpHrs As Double?
     <Column(Storage:="_fldTimeCardMarkUpDollars", DbType:="Float", UpdateCheck:=UpdateCheck.Never)> _
@@ -2551,8 +2551,8 @@ Partial Public Class tblToDo
     Public Property fldToDoContactID As Integer?
     <Column(Storage:="_fldToDoPriority", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldToDoPriority As Integer?
-    <Column(Storage:="_fldToDoCompleted", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldToDoCompleted As Boolean?
+    <Column(Storage:="_fldToDoCompleted", DbType:="Bit NOT NULL", UpdateCheck:=UpdateCheck.Never)> _
+    Public Property fldToDoCompleted As Boolean
     <Column(Storage:="_fldToDoCompletedDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldToDoCompletedDate As Date?
     <Column(Storage:="_fldToDoCompletedStaffID", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
@@ -2581,7 +2581,7 @@ Partial Public Class tblToDo
     Public Property fldToDoSubject As String
     <Column(Storage:="_fldToDoFor", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldToDoFor As String
-    <Column(Storage:="_fldToDoNotes", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
+    <Column(Storage:="_fldToDoNotes", DbType:="NVarChar(MAX)", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldToDoNotes As String
     <Column(Storage:="_fldCreatedDate", DbType:="DateTime", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldCreatedDate As Date?

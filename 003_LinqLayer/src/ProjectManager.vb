@@ -167,12 +167,12 @@ Public Class ProjectManager
                         thisProject.DueDate = thisProject.DueDate.AddDays(.FirstDueDateDays - 1)
                     End If
                     If projectDescription.DueDateCount >= 2 Then
-                        thisProject.FirstExtentionDueDate = dProjectBasis.AddMonths(.FirstDueDateMonths)
-                        thisProject.FirstExtentionDueDate = thisProject.FirstExtentionDueDate.AddDays(.FirstDueDateDays - 1)
+                        thisProject.FirstExtentionDueDate = dProjectBasis.AddMonths(.SecondDueDateMonths)
+                        thisProject.FirstExtentionDueDate = thisProject.FirstExtentionDueDate.AddDays(.SecondDueDateDays - 1)
                     End If
                     If projectDescription.DueDateCount >= 3 Then
-                        thisProject.SecondExtentionDueDate = dProjectBasis.AddMonths(.SecondDueDateMonths)
-                        thisProject.SecondExtentionDueDate = thisProject.SecondExtentionDueDate.AddDays(.SecondDueDateDays - 1)
+                        thisProject.SecondExtentionDueDate = dProjectBasis.AddMonths(.ThirdDueDateMonths)
+                        thisProject.SecondExtentionDueDate = thisProject.SecondExtentionDueDate.AddDays(.ThirdDueDateDays - 1)
                     End If
                     If .EstimateCount >= 1 Then
                         thisProject.Estimate1stQuarterDueDate = dProjectBasis.AddMonths(.FirstEstimateMonths)

@@ -62,7 +62,7 @@ Public Class ProjectNotes
         Set(value As Date)
             ' Only the time is kept, and its date part carries no meaning. Seconds are lost
             ' wherever the culture's short time format leaves them out.
-            ProjectNotesTable.fldProjectNoteTime = CDate(value.ToShortTimeString)
+            ProjectNotesTable.fldProjectNoteTime = CDate("12/30/1899 " & value.ToShortTimeString)
         End Set
     End Property
     Public Property EmployeeID As Integer

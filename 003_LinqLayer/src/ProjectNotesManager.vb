@@ -28,9 +28,9 @@ Public Class ProjectNotesManager
     ''' insert is submitted immediately.
     ''' </summary>
     Sub Copy(ByVal OldProjectID As Integer, ByVal NewProjectID As Integer)
-        Dim tpn As New ProjectNotes
         For Each n As ProjectNotes In Me
             If n.ProjectID = OldProjectID Then
+                Dim tpn As New ProjectNotes
                 tpn.ProjectID = NewProjectID
                 tpn.Text = n.Text
                 tpn.Print = n.Print

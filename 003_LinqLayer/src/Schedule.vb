@@ -197,6 +197,7 @@ Public Class Schedule
         End Get
         Set(ByVal value As Boolean)
             ScheduleTable.fldScheduleCompleted = value
+            ReminderNeedsUpdated = True
             Me.HasChanged = True
         End Set
     End Property

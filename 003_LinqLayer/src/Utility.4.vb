@@ -162,11 +162,11 @@ Partial Module Utility
                 End If
             Case 3
                 'Monthly
-                Dim Months As Integer = dt.Month - mc.MyCompany1.PayRollEndDate.Month
+                Dim Months As Integer = (dt.Year - mc.MyCompany1.PayRollEndDate.Year) * 12 + dt.Month - mc.MyCompany1.PayRollEndDate.Month
                 If mc.MyCompany1.PayRollEndDate.Day >= dt.Day Then
                     Return mc.MyCompany1.PayRollEndDate.AddMonths(Months)
                 Else
-                    Return mc.MyCompany1.PayRollEndDate
+                    Return mc.MyCompany1.PayRollEndDate.AddMonths(Months + 1)
                 End If
             Case 4
                 'Bi-Monthly

@@ -134,9 +134,9 @@ Partial Module Utility
             End If
             Dim Smtp As SmtpClient
             Smtp = New SmtpClient(SMTPServer, SMTPPort)
-            ' Explicit credentials are set only when the company's authentication type is 2. Any
+            ' Explicit credentials are set only when the company's authentication type is 1. Any
             ' other value uses the Windows credentials of the current process.
-            If .EmailSMTPAuthenticationType = 2 Then
+            If .EmailSMTPAuthenticationType = 1 Then
                 Dim Credentials As New System.Net.NetworkCredential(SMTPUserName, SMTPPassword)
                 Smtp.Credentials = Credentials
             Else

@@ -76,11 +76,14 @@ Public Class ContactTests
         Dim payer As Integer = NewContact(Unique("Payer"))
         Dim name As String = Unique("Child")
         Dim id As Integer = NewContact(name)
-        Db.Run("UPDATE tblContacts SET fldBillingContactID = @p WHERE fldContactID = @id", "@p", payer, "@id", id)
+        Db.Run("UPDATE tblContacts SET fldBillingContactID = @p, fldAssignedEmpID = 1 WHERE fldContactID = @id", "@p", payer, "@id", id)
+        Db.Run("UPDATE tblMyCompanyInfo SET fldCustom1Label = 'Referred By'")
         Using cm As New ContactManager(id, ContactManager.ID_Type.ContactID, -1)
             Dim c As Contact = cm.GetContact(id)
             Assert.Equal(payer, c.BillingContact.ContactID)
-            Dim csv As String = cm.ExportToCSV(New ContactManager.ExportFields With {.CompanyName = True, .City = True})
+            Dim csv As String = cm.ExportToCSV(New ContactManager.ExportFields With {.CompanyName = True, .City = True, .AccountMgr = True, .Custom1 = True})
+            Assert.Contains("""Office Manager""", csv)
+            Assert.Contains("""Referred By""", csv)
             Assert.Contains("""" & name & """", csv)
             Assert.Contains("""Springfield""", csv)
         End Using
@@ -95,6 +98,15 @@ Public Class ContactTests
             Assert.NotEmpty(names.Search(name.Split(" "c)(1)))
             Dim cn As ContactName = names.First(Function(n) n.ContactID = id)
             Assert.Contains("5551234567", String.Join(",", names.GetPhoneNumbers(cn)).Replace("(", "").Replace(")", "").Replace(" ", "").Replace("-", ""))
+        End Using
+        Using cm As New ContactManager(id, ContactManager.ID_Type.ContactID, -1)
+            Dim c As Contact = cm.GetContact(id)
+            cm.AddAltContact(c).HomePhone = "555-987-6543"
+            cm.Save(c)
+        End Using
+        Using names As New ContactNameManager(True, -1, True)
+            Assert.Contains(names.Search("987-6543"), Function(n) n.Name = CStr(id))
+            Assert.DoesNotContain(names.Search("Gammon"), Function(n) n.Name = CStr(id))
         End Using
     End Sub
 End Class

@@ -46,7 +46,7 @@ Public Class InvoiceTests
     Public Sub MailGoesThroughTheCompanysSmtpServerOrOutlook()
         Dim server As SimpleSmtpServer = SimpleSmtpServer.Start(2525)
         Try
-            Db.Run("UPDATE tblMyCompanyInfo SET fldEmailSendType = 2, fldEmailSMTPServer = 'localhost;2525', fldEmailSMTPMailFrom = 'office@example.com', fldEmailSMTPAccount = 'office', fldEmailSMTPPassword = 'secret', fldEmailSMTPAuthenticationType = 2")
+            Db.Run("UPDATE tblMyCompanyInfo SET fldEmailSendType = 2, fldEmailSMTPServer = 'localhost;2525', fldEmailSMTPMailFrom = 'office@example.com', fldEmailSMTPAccount = 'office', fldEmailSMTPPassword = 'secret', fldEmailSMTPAuthenticationType = 1")
             Assert.True(Utility.SendEmail("client@example.com", "Statement", "Your statement is attached."))
             Assert.Equal(1, server.ReceivedEmailCount)
             Assert.Equal("Statement", server.ReceivedEmail(0).Headers("Subject"))

@@ -46,10 +46,50 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub DueDatesOnADayOffMoveByTheDescriptionsRule()
-        Dim h As New HolidayManager()
-        Assert.Equal(New Date(2026, 3, 9), h.SkipDaysOff(New Date(2026, 3, 7), 1))
-        Assert.Equal(New Date(2026, 3, 6), h.SkipDaysOff(New Date(2026, 3, 8), 2))
-        Assert.Equal(New Date(2026, 3, 7), h.SkipDaysOff(New Date(2026, 3, 7), 0))
+    Public Sub ExtensionsFollowTheDescriptionsSecondAndThirdRules()
+        Dim descID As Integer = CInt(Db.Run("INSERT INTO valtblProjectDescriptions (fldProjectDescription, fldUseOffsets, fldProjectDescDueDateCount, fldProjectDescFirstDueDateMonths, fldProjectDescFirstDueDateDays, fldProjectDescSecondDueDateMonths, fldProjectDescSecondDueDateDays, fldProjectDescThirdDueDateMonths, fldProjectDescThirdDueDateDays, fldTaxYearFlag, fldUseFYE, fldSkipDaysOff) VALUES ('1120', 1, 3, 3, 18, 9, 17, 11, 1, 1, 0, 0); SELECT CONVERT(Int, SCOPE_IDENTITY())"))
+        Using pm As New ProjectManager()
+            Dim p As Project = pm.Create()
+            p.Year = 2025
+            p.DescriptionID = descID
+            pm.GetProjectDates(p)
+            Assert.Equal(New Date(2026, 4, 18), p.DueDate)
+            Assert.Equal(New Date(2026, 10, 17), p.FirstExtentionDueDate)
+            Assert.Equal(New Date(2026, 12, 1), p.SecondExtentionDueDate)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AProjectShowsItsDescriptionAndIsListedOpenAndCreatedWithTheCompanysType()
+        Dim contactID As Integer = CInt(Db.Run("INSERT INTO tblContacts (fldCompanyName, fldCurrent) VALUES (@n, 1); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@n", Unique("Desc")))
+        Dim descID As Integer = CInt(Db.Run("INSERT INTO valtblProjectDescriptions (fldProjectDescription) VALUES ('Payroll'); SELECT CONVERT(Int, SCOPE_IDENTITY())"))
+        Using pm As New ProjectManager(contactID, True)
+            Dim p As Project = pm.Create()
+            p.ContactID = contactID
+            p.DescriptionID = descID
+            pm.Save(p)
+            Assert.Equal("Payroll", p.Description)
+            p.CreateProject()
+        End Using
+        Using pm As New ProjectManager(contactID, False)
+            Assert.Equal(2, pm.Count)
+        End Using
+        Assert.Equal(1, Db.Run("SELECT COUNT(*) FROM tblProject WHERE fldProjectContactID = @c AND fldProjectType = 1", "@c", contactID))
+    End Sub
+
+    <Fact>
+    Public Sub EveryNoteOfAProjectIsCopiedToAnother()
+        Dim fromID As Integer = CInt(Db.Run("INSERT INTO tblProject (fldProjectContactID) VALUES (900006); SELECT CONVERT(Int, SCOPE_IDENTITY())"))
+        Dim toID As Integer = CInt(Db.Run("INSERT INTO tblProject (fldProjectContactID) VALUES (900006); SELECT CONVERT(Int, SCOPE_IDENTITY())"))
+        For Each note In {"Called client", "Sent organizer"}
+            Db.Run("INSERT INTO tblProjectNotes (fldProjectNoteProjectID, fldProjectNoteText, fldProjectNotePrint, fldProjectNoteDate, fldProjectNoteTime, fldProjectNoteEmployeeID, fldProjectNoteEstimate) VALUES (@p, @t, 0, '2026-03-02', '1899-12-30 14:30', 1, 0)", "@p", fromID, "@t", note)
+        Next
+        Using nm As New ProjectNotesManager(fromID)
+            nm.Copy(fromID, toID)
+        End Using
+        Using nm As New ProjectNotesManager(toID)
+            Assert.Equal({"Called client", "Sent organizer"}, nm.Select(Function(n) n.Text).OrderBy(Function(t) t).ToArray())
+            Assert.Equal(New TimeSpan(14, 30, 0), nm(0).NoteTime.TimeOfDay)
+        End Using
     End Sub
 End Class

@@ -26,6 +26,67 @@ Public Class ScheduleTests
             Utility.CompleteActivityListEvent(a)
         End Using
         Assert.Equal(True, Db.Run("SELECT fldScheduleCompleted FROM tblSchedule WHERE fldScheduleID = @s", "@s", id))
+        Assert.Equal(True, Db.Run("SELECT fldDone FROM tblCurrentEvents WHERE fldEventID = @e", "@e", eventID))
+    End Sub
+
+    <Fact>
+    Public Sub OpenOnlyListsFindANewlySavedOpenItem()
+        Dim contactID As Integer = NewContactID()
+        Using cm As New CallsManager(contactID)
+            Dim c As Calls = cm.AddNew()
+            c.ContactID = contactID
+            c.Subject = "Open call"
+            cm.Save(c)
+        End Using
+        Using tm As New ToDoManager(contactID)
+            Dim t As ToDo = tm.AddNew()
+            t.ContactID = contactID
+            t.Subject = "Open to-do"
+            tm.Save(t)
+        End Using
+        Using sm As New ScheduleManager(1, contactID)
+            Dim s As Schedule = sm.AddNew()
+            s.ContactID = contactID
+            s.ScheduleDate = Date.Today
+            sm.Save(s)
+        End Using
+        Using tm As New TimeCardManager(1, Date.Today)
+            Dim tc As TimeCard = tm.AddNew()
+            tc.ContactID = contactID
+            tc.WorkCodeID = 9
+            tc.Billable = True
+            tm.Save(tc)
+        End Using
+        Using cm As New CallsManager(contactID, False)
+            Assert.Single(cm)
+        End Using
+        Using tm As New ToDoManager(contactID, False)
+            Assert.Single(tm)
+        End Using
+        Using sm As New ScheduleManager(contactID, False)
+            Assert.Single(sm)
+        End Using
+        Using tm As New TimeCardManager(contactID, TimeCardManager.InvoicedType.Not_Invoiced)
+            Assert.Single(tm)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheReminderAndListDatesCountTheirUnitsBackFromTheEvent()
+        Using am As New ActivityManager()
+            Dim a As Activity = am.Create()
+            a.EventDate = New Date(2026, 3, 31, 10, 0, 0)
+            a.PopupOn = True
+            a.PopupUnit = 3
+            a.PopupValue = 2
+            a.ActivityListOn = True
+            a.ActivityListUnit = 3
+            a.ActivityListValue = 2
+            a.ReminderDate = Date.Now
+            a.ActivityListDate = Date.Now
+            Assert.Equal(New Date(2026, 3, 29, 10, 0, 0), a.ReminderDate)
+            Assert.Equal(New Date(2026, 3, 29, 10, 0, 0), a.ActivityListDate)
+        End Using
     End Sub
 
     <Fact>

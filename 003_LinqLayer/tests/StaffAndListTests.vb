@@ -18,13 +18,29 @@ Public Class StaffAndListTests
     End Sub
 
     <Fact>
-    Public Sub TheCompanyRecordIsReadFromTheCompanyRow()
-        Using mc As New MyCompany()
-            Assert.Equal("My Company", mc.MyCompany1.CompanyName)
-            Assert.Equal("1 Main Street", mc.MyCompany1.AddressLine1)
+    Public Sub TheUserIsAmongTheCurrentStaff()
+        Using em As New EmployeeManager(True)
+            Assert.Contains(em, Function(e) e.EmployeeID = 1)
         End Using
-        Using mc As New MyCompany(12345)
-            Assert.Equal("My Company", mc.MyCompany1.CompanyName)
+    End Sub
+
+    <Fact>
+    Public Sub ALetterLongerThan255CharactersIsKeptWhole()
+        Dim body As String = "{\rtf1 " & New String("x"c, 400) & "}"
+        Dim id As Integer
+        Using fm As New FormLetterManager(FormLetter.Form_Letter_Type.Client_Services)
+            Dim l As FormLetter = fm.AddNew()
+            l.Title = Unique("Long")
+            l.Body = body
+            l.Signature = body
+            fm.Save(l)
+            id = l.FormLetterID
+        End Using
+        Using fm As New FormLetterManager(FormLetter.Form_Letter_Type.Client_Services)
+            Dim l As FormLetter = fm.First(Function(x) x.FormLetterID = id)
+            Assert.Equal(body, l.Body)
+            Assert.Equal(body, l.Signature)
+            fm.Delete(l)
         End Using
     End Sub
 

@@ -31,6 +31,8 @@ Public Class TimeCardTests
     <InlineData(1, 1, Nothing, 0, 0, "2026-03-08", "2026-03-08")>
     <InlineData(2, 6, "2026-01-09", 0, 0, "2026-03-10", "2026-03-20")>
     <InlineData(3, 6, "2026-01-25", 0, 0, "2026-03-10", "2026-03-25")>
+    <InlineData(3, 6, "2026-01-25", 0, 0, "2026-03-28", "2026-04-25")>
+    <InlineData(3, 6, "2026-01-25", 0, 0, "2027-02-10", "2027-02-25")>
     <InlineData(4, 6, Nothing, 1, 16, "2026-03-20", "2026-03-31")>
     Public Sub ThePayPeriodEndFollowsTheCompanysPayroll(type As Integer, weekday As Integer, anchor As String, first As Integer, second As Integer, day As String, expected As String)
         PayPeriods(type, weekday, If(anchor Is Nothing, Nothing, CObj(Date.Parse(anchor))), first, second)

@@ -1,6 +1,6 @@
 // Part of the SQL Server stand-in: turns a T-SQL batch into SQLite statements. It works on tokens:
 // splits the batch into statements (T-SQL needs no semicolons), and rewrites what SQLite spells
-// otherwise (TOP, ISNULL, CONVERT/CAST, [dbo]., N'', string +, IDENTITY columns, ALTER TABLE ADD).
+// otherwise (TOP, ISNULL, CONVERT/CAST, [dbo]., N'', string +, IDENTITY and computed columns, ALTER TABLE ADD).
 using System.Text;
 
 namespace SqlServerStandIn
@@ -285,10 +285,12 @@ namespace SqlServerStandIn
             return "CREATE TABLE " + name + " (" + string.Join(", ", cols) + ")";
         }
 
-        // name type [IDENTITY(s,i)] [NULL | NOT NULL] [DEFAULT x] [PRIMARY KEY] ...
+        // name type [IDENTITY(s,i)] [NULL | NOT NULL] [DEFAULT x] [PRIMARY KEY] ..., or name AS (expression)
         static string ColumnDef(List<Tok> d, out bool isIdentity)
         {
             string name = "[" + d[0].Name + "]";
+            isIdentity = false;
+            if (d[1].Is("AS")) return name + " AS " + Emit(Rewrite(d.GetRange(2, d.Count - 2), c => false, p => null)); // a computed column
             int i = 1;
             string type = d[i++].Name;
             if (i < d.Count && d[i].IsOp("("))

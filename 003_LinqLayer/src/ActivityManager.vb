@@ -78,19 +78,11 @@ Public Class ActivityManager
     End Function
 
     ''' <summary>
-    ''' Inserts a new activity (EventID 0) or writes the changes of a stored one. An activity
-    ''' loaded by another context has its values copied onto this context's row.
+    ''' Inserts a new activity (EventID 0) or writes the changes of a stored one.
     ''' </summary>
     Public Sub Save(ByVal a As Activity)
         If a.EventID = 0 Then
             db.tblCurrentEvents.InsertOnSubmit(a.ActivityTable)
-        ElseIf db.tblCurrentEvents.GetOriginalEntityState(a.ActivityTable) Is Nothing Then
-            Dim row = db.tblCurrentEvents.FirstOrDefault(Function(x) x.fldEventID = a.EventID)
-            If row Is Nothing Then Exit Sub
-            For Each member In db.Mapping.GetMetaType(GetType(tblCurrentEvent)).PersistentDataMembers
-                If Not member.IsPrimaryKey Then member.MemberAccessor.SetBoxedValue(row, member.MemberAccessor.GetBoxedValue(a.ActivityTable))
-            Next
-            a.ActivityTable = row
         End If
         db.SubmitChanges()
     End Sub

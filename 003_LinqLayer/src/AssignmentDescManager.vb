@@ -21,10 +21,6 @@ End Class
 Public Class AssignmentDesc
     Implements IDisposable
 
-    Public Sub New()
-        AssignmentDescTable = New valTblProjectStatus
-    End Sub
-
     Public Sub New(ByVal Row As valTblProjectStatus)
         AssignmentDescTable = Row
     End Sub

@@ -10,31 +10,7 @@ Public Class ContactDependant
         DependantTable = Row
     End Sub
 
-    Private _DependantTable As tblFamilyInfo
-    Public Property DependantTable() As tblFamilyInfo
-        Get
-            Return _DependantTable
-        End Get
-        Set(ByVal value As tblFamilyInfo)
-            _DependantTable = value
-        End Set
-    End Property
-
-    Public ReadOnly Property DependantID() As Integer
-        Get
-            Return nz(DependantTable.fldFamilyInfoID, 0)
-        End Get
-    End Property
-
-    Public Property ContactID() As Integer
-        Get
-            Return nz(DependantTable.fldContactID, 0)
-        End Get
-        Set(ByVal value As Integer)
-            DependantTable.fldContactID = value
-        End Set
-    End Property
-
+    Private DependantTable As tblFamilyInfo
     Public Property FirstName() As String
         Get
             Return nz(DependantTable.fldFirstName, "")
@@ -91,6 +67,6 @@ Public Class ContactDependant
 
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _DependantTable = Nothing
+        DependantTable = Nothing
     End Sub
 End Class

@@ -170,16 +170,15 @@ Public Class ContactName
     ''' Read-only because it is the key. Save matches the row on it, and GetAlts loads the
     ''' related lists by it.
     ''' </summary>
+    Public ReadOnly Property ContactID() As Integer
+        Get
+            Return nz(_ID, 0)
+        End Get
+    End Property
     ''' <summary>The contact that bills for this one, or the contact itself when it bills itself.</summary>
     Public ReadOnly Property ParentContactID() As Integer
         Get
             Return If(_BillTo = 0, _ID, _BillTo)
-        End Get
-    End Property
-
-    Public ReadOnly Property ContactID() As Integer
-        Get
-            Return nz(_ID, 0)
         End Get
     End Property
     Public Property AccountNumber() As String

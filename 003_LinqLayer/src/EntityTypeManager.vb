@@ -21,10 +21,6 @@ End Class
 Public Class EntityType
     Implements IDisposable
 
-    Public Sub New()
-        EntityTypeTable = New valTblEntityType
-    End Sub
-
     Public Sub New(ByVal Row As valTblEntityType)
         EntityTypeTable = Row
     End Sub

@@ -28,10 +28,6 @@ End Class
 Public Class Profession
     Implements IDisposable
 
-    Public Sub New()
-        ProfessionTable = New valTblProfession
-    End Sub
-
     Public Sub New(ByVal Row As valTblProfession)
         ProfessionTable = Row
     End Sub
@@ -58,15 +54,6 @@ Public Class Profession
         End Get
         Set(ByVal value As String)
             ProfessionTable.fldProfession = value
-        End Set
-    End Property
-
-    Public Property Current() As Boolean
-        Get
-            Return nz(ProfessionTable.fldCurrent, False)
-        End Get
-        Set(ByVal value As Boolean)
-            ProfessionTable.fldCurrent = value
         End Set
     End Property
 

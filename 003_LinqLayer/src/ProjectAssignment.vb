@@ -62,24 +62,6 @@ Public Class ProjectAssignment
         End Set
     End Property
 
-    Public Property StatusDate() As Date
-        Get
-            Return nz(AssignmentTable.fldStatusDate, NullDate)
-        End Get
-        Set(ByVal value As Date)
-            AssignmentTable.fldStatusDate = value
-        End Set
-    End Property
-
-    Public Property StatusNote() As String
-        Get
-            Return nz(AssignmentTable.fldStatusNote, "")
-        End Get
-        Set(ByVal value As String)
-            AssignmentTable.fldStatusNote = value
-        End Set
-    End Property
-
 
     Public Sub Dispose() Implements IDisposable.Dispose
         _AssignmentTable = Nothing

@@ -298,10 +298,6 @@ Partial Module Utility
     End Function
 
     ''' <summary>
-    ''' Each query loop keeps the last matching row. For most types the created date is preferred
-    ''' and the item's own date is the fallback.
-    ''' </summary>
-    ''' <summary>
     ''' The date an activity is due: the call, to-do or appointment date, or the project's due
     ''' date; the activity's own date for other types.
     ''' </summary>

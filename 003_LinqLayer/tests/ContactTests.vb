@@ -90,6 +90,41 @@ Public Class ContactTests
     End Sub
 
     <Fact>
+    Public Sub AContactListsItsRelatedContactsByRelationshipType()
+        Dim typeID As Integer
+        Using rm As New RelationshipTypeManager()
+            Dim r As RelationshipType = rm.AddNew()
+            r.RelationDescription = "Spouse"
+            rm.Save(r)
+            typeID = r.RelationID
+        End Using
+        Dim id As Integer = NewContact(Unique("Rel"))
+        Dim kin As Integer = NewContact(Unique("Kin"))
+        Db.Run("INSERT INTO tblRelationships (fldContact1, fldContact2, fldRelationshipTypeID) VALUES (@a, @b, @t)", "@a", id, "@b", kin, "@t", typeID)
+        Using cm As New ContactManager(id, ContactManager.ID_Type.ContactID, -1)
+            Dim rel As ContactRelationship = cm.GetContact(id).Relationships.Single()
+            Assert.Equal(kin, rel.Contact2.ContactID)
+            Assert.Equal("Spouse", rel.RelationshipTypeDesc)
+        End Using
+        Using rm As New RelationshipTypeManager()
+            rm.Delete(rm.First(Function(r) r.RelationID = typeID))
+        End Using
+        Assert.Equal(0, Db.Run("SELECT COUNT(*) FROM valTblBusinessRelationships WHERE fldBusinessRelationID = @t", "@t", typeID))
+    End Sub
+
+    <Fact>
+    Public Sub ContactsAreLoadedByTheirServiceLabels()
+        Dim id As Integer = NewContact(Unique("Payroll"))
+        Db.Run("UPDATE tblContacts SET fldPayrollLabel = 1 WHERE fldContactID = @id", "@id", id)
+        Using cm As New ContactManager(New Object())
+            cm.GetFromFilter(Payroll:=True)
+            Assert.True(cm.Contains(id))
+            cm.GetFromFilter(Tax:=True)
+            Assert.False(cm.Contains(id))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ContactNamesAreSearchedByNameAndPhone()
         Dim name As String = Unique("Findme")
         Dim id As Integer = NewContact(name)

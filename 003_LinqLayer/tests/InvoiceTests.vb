@@ -73,6 +73,38 @@ Public Class InvoiceTests
         End Using
     End Sub
     <Fact>
+    Public Sub MileageIsLoadedByTimeCardAndByInvoice()
+        Dim contactID As Integer = NewContactID()
+        Dim invoiceID As Integer = CInt(Db.Run("INSERT INTO tblInvoice (fldInvoiceContactID) VALUES (@c); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@c", contactID))
+        Dim card As Integer = CInt(Db.Run("INSERT INTO tblTimeCard (fldTimeCardContactID, fldTimeCardInvoiceID) VALUES (@c, @i); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@c", contactID, "@i", invoiceID))
+        Db.Run("INSERT INTO tblTimeCardMileage (fldTCMileageTimeCardID, fldTCMileageStart, fldTCMileageStop, fldTCMileageTotal) VALUES (@t, 100, 142, 42)", "@t", card)
+        Using mm As New MileageLineItemManager(card, MileageLineItemManager.ItemIDType.TimeCard)
+            Assert.Equal(42, mm.Single().MileageTotal)
+        End Using
+        Using mm As New MileageLineItemManager(invoiceID, MileageLineItemManager.ItemIDType.Invoice)
+            Assert.Equal(card, mm.Single().TimeCardID)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WorkCodeLineItemsAreSavedAtSummaryAndPartialDetail()
+        Dim contactID As Integer = NewContactID()
+        Dim card As Integer = CInt(Db.Run("INSERT INTO tblTimeCard (fldTimeCardContactID, fldTimeCardWorkCodeID, fldTimeCardTotalTime, fldTimeCardBillableTime, fldTimeCardBillableRate, fldTimeCardBillable, fldTimeCardDate) VALUES (@c, 9, 2, 2, 150, 1, '2026-03-02'); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@c", contactID))
+        Using im As New InvoiceManager(contactID)
+            Dim inv As Invoice = im.CreateNewInvoice(contactID)
+            inv.InvoiceTimeCards.AddTimeCard(card)
+            im.Save(inv)
+            inv.InvoiceTypeNew = InvoiceManager.InvoiceType.WorkCode_Invoice
+            For Each level In {InvoiceManager.InvoiceDetailLevel.Partial_Detail, InvoiceManager.InvoiceDetailLevel.Summary_Detail}
+                inv.LevelOfDetail = level
+                inv.SaveInvoiceLineItems()
+                Assert.Equal(1, Db.Run("SELECT COUNT(*) FROM tblInvoiceWorkCodeDescription WHERE fldIWCDInvoiceID = @i", "@i", inv.InvoiceID))
+                Assert.Equal(300D, CDec(Db.Run("SELECT TotalBillableDollars FROM tblInvoiceWorkCodeDescription WHERE fldIWCDInvoiceID = @i", "@i", inv.InvoiceID)))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub InvoiceSettingsComeFromTheContactTheCompanyOrTheInvoice()
         Dim contactID As Integer = NewContactID()
         Db.Run("UPDATE tblContacts SET fldInvoiceDefaultPrintAging = 1, fldInvoiceDefaultPrintHours = 0 WHERE fldContactID = @c", "@c", contactID)

@@ -36,6 +36,41 @@ Public Class LookupListTests
             m.Delete(l)
         End Using
         Assert.Equal(0, Db.Run("SELECT COUNT(*) FROM valTblLocations WHERE fldLocationDesc = @d", "@d", loc))
+
+        Dim country As String = Unique("Freedonia")
+        Using m As New CountryManager()
+            m.AddNew().Name = country
+            m.Save()
+        End Using
+        Using m As New CountryManager()
+            m.Delete(m.Single(Function(c) c.Name = country))
+        End Using
+        Assert.Equal(0, Db.Run("SELECT COUNT(*) FROM valTblCountries WHERE fldCountryName = @d", "@d", country))
+    End Sub
+
+    <Fact>
+    Public Sub AvailabilityIsSavedAndLoadedByEntityAndDay()
+        Dim entityID As Integer = New Random().Next(100000, 1000000)
+        Using am As New AvailabilityManager()
+            For Each type In {AvailabilityManager.enEntityType.Staff, AvailabilityManager.enEntityType.Client}
+                Dim a As Availability = am.AddNew()
+                a.EntityTypeID = type
+                a.EntityID = entityID
+                a.AvailablilityBegin = New Date(2026, 5, 4, 9, 30, 0)
+                a.Available = True
+                a.HasChanged = True
+            Next
+            am.Save()
+        End Using
+        Using am As New AvailabilityManager(AvailabilityManager.enEntityType.Staff, entityID, New Date(2026, 5, 4))
+            Assert.Single(am)
+        End Using
+        Using am As New AvailabilityManager(entityID, New Date(2026, 5, 5))
+            Assert.Empty(am)
+        End Using
+        Using am As New AvailabilityManager(entityID)
+            Assert.Equal(AvailabilityManager.enEntityType.Client, CType(am.Single().EntityTypeID, AvailabilityManager.enEntityType))
+        End Using
     End Sub
 
     <Fact>

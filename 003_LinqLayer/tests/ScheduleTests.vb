@@ -127,6 +127,42 @@ Public Class ScheduleTests
     End Sub
 
     <Fact>
+    Public Sub ADocumentReviewIsSavedWithItsActivityListEntry()
+        Dim docID As Integer = CInt(Db.Run("INSERT INTO tblDocuments (fldDocumentCompanyID, fldDocumentFileName) VALUES (@c, 'Engagement'); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@c", NewContactID()))
+        Dim rm As New DocumentReviewManager(docID)
+        Dim r As DocumentReview = rm.AddNew()
+        r.DocumentID = docID
+        r.EmployeeID = 1
+        r.ReviewDate = Date.Today
+        r.Subject = "Check the signature"
+        r.HasChanged = True
+        rm.Save(r)
+        Dim reviewID As Integer = r.DocumentReviewID
+        Using am As New ActivityManager()
+            Assert.Equal("Check the signature", am.GetActivity(Utility.GetEventID(reviewID, Utility.REVIEW_EVENT, 1)).Description)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEntrysNewPriorityIsGivenToItsCall()
+        Dim contactID As Integer = NewContactID()
+        Dim callID As Integer
+        Using cm As New CallsManager(contactID)
+            Dim c As Calls = cm.AddNew()
+            c.ContactID = contactID
+            c.CallFor = 1
+            c.Popup = True
+            c.ReminderDateTime = Date.Now
+            cm.Save(c)
+            callID = c.CallID
+        End Using
+        Using am As New ActivityManager()
+            Utility.UpdateActivityListEventPriority(am.GetActivity(Utility.GetEventID(callID, 1, 1)), 3)
+        End Using
+        Assert.Equal(3, Db.Run("SELECT fldPriority FROM tblCalls WHERE fldCallID = @c", "@c", callID))
+    End Sub
+
+    <Fact>
     Public Sub TheActivityListSortsTheEmployeesOpenEvents()
         Dim tag As String = Unique("Act")
         Using am As New ActivityManager()

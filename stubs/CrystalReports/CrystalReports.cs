@@ -69,7 +69,6 @@ namespace CrystalDecisions.CrystalReports.Engine
 
     public class ReportClass : ReportDocument
     {
-        public virtual string ResourceName { get; set; }
     }
 }
 

@@ -20,13 +20,11 @@ namespace Microsoft.Office.Interop.Excel
 
     public class Application
     {
-        public Workbook ActiveWorkbook { get; set; } = new Workbook();
+        public Workbook ActiveWorkbook { get; } = new Workbook();
     }
 
     public class Workbook
     {
-        public string FullName { get; private set; }
-
         public void SaveAs(object Filename, XlFileFormat FileFormat, object Password, object WriteResPassword, object ReadOnlyRecommended, object CreateBackup,
             XlSaveAsAccessMode AccessMode, object ConflictResolution, object AddToMru, object TextCodepage, object TextVisualLayout, object Local)
         {
@@ -43,7 +41,6 @@ namespace Microsoft.Office.Interop.Excel
                 Part(zip, "xl/_rels/workbook.xml.rels", "<Relationships xmlns=\"http://schemas.openxmlformats.org/package/2006/relationships\"><Relationship Id=\"rId1\" Type=\"http://schemas.openxmlformats.org/officeDocument/2006/relationships/worksheet\" Target=\"worksheets/sheet1.xml\"/></Relationships>");
                 Part(zip, "xl/worksheets/sheet1.xml", "<worksheet xmlns=\"http://schemas.openxmlformats.org/spreadsheetml/2006/main\"><sheetData/></worksheet>");
             }
-            FullName = path;
         }
 
         private static void Part(ZipArchive zip, string name, string xml)

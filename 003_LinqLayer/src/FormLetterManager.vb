@@ -132,6 +132,12 @@ Public Class FormLetterManager
             {"3", "79", "Quarter 2 Estimate Due Date"},
             {"3", "80", "Quarter 3 Estimate Due Date"},
             {"3", "81", "Quarter 4 Estimate Due Date"},
+            {"3", "83", "Project Due Date Prior Month"},
+            {"3", "84", "Project Due Date Month"},
+            {"3", "85", "Project Due Date Next Month"},
+            {"3", "86", "Project Due Date Prior Month Year"},
+            {"3", "87", "Project Due Date Month Year"},
+            {"3", "88", "Project Due Date Next Month Year"},
             {"3", "96", "Print As"}
         }
 

@@ -7,7 +7,7 @@ Public Class DatabaseUpdateTests
         Db.Run("UPDATE tblDBVersion SET fldVersion = @v", "@v", target - 0.5)
         Try
             Assert.True(update.NeedsUpdates())
-            MessageBoxes.Answer("OK")
+            Dialogs.Answer("OK")
             update.RunUpdates()
             Assert.Equal(target, CDbl(Db.Run("SELECT MAX(fldVersion) FROM tblDBVersion")))
             Assert.False(update.NeedsUpdates())

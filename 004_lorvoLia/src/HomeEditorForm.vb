@@ -101,7 +101,7 @@ Public Class HomeEditorForm
 
     End Sub
 
-    Private Sub cboMergeFields_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMergeFields.SelectedIndexChanged
+    Private Sub cboMergeFields_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMergeFields.SelectionChangeCommitted
 
         If cboMergeFields.SelectedIndex > -1 Then
             Dim TargetMergeField As LinqLayer.MergeField = DirectCast(cboMergeFields.SelectedItem, LinqLayer.MergeField)
@@ -398,7 +398,7 @@ Public Class HomeEditorForm
 
         AddHandler ProjectFormLetterForm.ExitApplication, AddressOf OnCloseApplication
         AddHandler ProjectFormLetterForm.CloseWindow, AddressOf OnCloseWindow
-
+        ProjectFormLetterForm.EditorForm = Me
         ProjectFormLetterForm.Show()
 
         ' This picks the same position in the print screen's letter list. It relies on both lists

@@ -37,6 +37,27 @@ Public Class PrintAppointmentFormLetters
         Utility.HideProgress()
     End Sub
 #End Region
+#Region " Form Load Event "
+    Private Sub PrintAppointmentFormLetters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Showing the form binds the staff and contact boxes again, and they select their first
+        ' row: every staff member and contact is the starting choice, as set above.
+        Utility.ClearSelection(cboStaff, cboCompanyName)
+    End Sub
+#End Region
+#Region " Print Option Changed "
+    ''' <summary>
+    ''' Shows the chosen report's title and description (kept in the option's Tag). As on the other
+    ''' print screens, e-mail and the address block are for standard letters only.
+    ''' </summary>
+    Private Sub PrintOption_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optPrint5160.CheckedChanged, optPrint5161.CheckedChanged, optPrintEnvelopes.CheckedChanged, optPrintStandard.CheckedChanged, optPrintWindow.CheckedChanged
+        Dim reportOption As RadioButton = TryCast(sender, RadioButton)
+        If reportOption Is Nothing OrElse Not reportOption.Checked Then Exit Sub
+        lblRptTitle.Text = reportOption.Text
+        lblRptDesc.Text = CStr(reportOption.Tag)
+        cmdEmail.Visible = optPrintStandard.Checked
+        chkOptPrintAddress.Enabled = optPrintStandard.Checked
+    End Sub
+#End Region
 #Region " Form Closing Event "
     Private Sub PrintAppointmentFormLetters_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Not CloseEventHandled Then
@@ -82,6 +103,10 @@ Public Class PrintAppointmentFormLetters
         EditorForm.Show()
         EditorForm.Opacity = 1
         Me.Close()
+    End Sub
+
+    Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
+        Utility.ClearSelection(cboStaff, cboCompanyName)
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
@@ -255,7 +280,7 @@ Public Class PrintAppointmentFormLetters
                     End Using
                     If WithBody Then
                         LetterTemplate.Title = selectedTemplate.Title
-                        LetterTemplate.Body = selectedTemplate.Body
+                        LetterTemplate.Body = GetBodySection(contactItem, selectedTemplate.Body)
                         If selectedTemplate.UseStaffSignatures Then
                             LetterTemplate.SignatureGraphic = FormLetterTemplate.GetStaffSignatureGraphic(contactItem.ContactID)
                             LetterTemplate.Signature = FormLetterTemplate.GetStaffSignature(contactItem.ContactID)
@@ -280,6 +305,26 @@ Public Class PrintAppointmentFormLetters
         Utility.HideProgress()
         Me.Cursor = Cursors.Default
         Return retVal
+    End Function
+
+    ''' <summary>
+    ''' The letter's body with the Print As date on top and, for a standard letter with Print
+    ''' Address checked, the contact's address block below it, as the other print screens put them.
+    ''' </summary>
+    Private Function GetBodySection(ByVal Contact As LinqLayer.Contact, ByVal Body As String) As String
+        Dim head As String = dtpPrintAsDate.Value.ToString("MMMM d, yyyy") & vbCrLf & vbCrLf
+        If chkOptPrintAddress.Checked AndAlso optPrintStandard.Checked Then
+            Dim lines = {Contact.PrintAs, Contact.AddressLine1, Contact.AddressLine2, Contact.AddressLine3}.Where(Function(l) l <> "").ToList()
+            Dim cityLine As String = String.Format("{0}, {1} {2}", Contact.City, Contact.StateName, Contact.ZipCode)
+            If Trim(cityLine) <> "," Then lines.Add(cityLine)
+            head &= String.Join(vbCrLf, lines) & vbCrLf & vbCrLf
+        End If
+        Using rtb As New RichTextBox()
+            rtb.Rtf = Body
+            rtb.SelectionStart = 0
+            rtb.SelectedText = head
+            Return rtb.Rtf
+        End Using
     End Function
 
     Private Function GetEmployeeName(ByVal EmployeeID As Integer) As String

@@ -106,6 +106,15 @@ Public Class PrintContactFormLetters
         Utility.HideProgress()
     End Sub
 #End Region
+#Region " Form Load Event "
+    Private Sub PrintContactFormLetters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Showing the form binds the filter boxes again, and they select their first row (seen
+        ' under Mono). The contact that selection put in the list is dropped and every filter
+        ' starts unset, as the constructor left them.
+        ContactList.Clear()
+        Utility.ClearSelection(filterCompanyName, filterContactType, filterEntityType, filterProfession)
+    End Sub
+#End Region
 #Region " Form CLosing Event "
     Private Sub PrintContactFormLetters_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' CloseEventHandled is True only when closing through the edit button, which has already
@@ -416,7 +425,9 @@ Public Class PrintContactFormLetters
 
         ' After the picker, any single-company choice is dropped. A non-empty list then locks out
         ' the company and service filters so the picked contacts are used as they are.
-        filterCompanyName.SelectedItem = Nothing
+        RemoveHandler filterCompanyName.SelectedIndexChanged, AddressOf filterCompanyName_SelectedIndexChanged
+        Utility.ClearSelection(filterCompanyName)
+        AddHandler filterCompanyName.SelectedIndexChanged, AddressOf filterCompanyName_SelectedIndexChanged
         If ContactList.Count > 0 Then
             filterCompanyName.Enabled = False
             grpClientServices.Enabled = False
@@ -679,9 +690,9 @@ Public Class PrintContactFormLetters
             query = From item In query Where item.ProfessionID = filterProfession.SelectedValue
         End If
         ' The group is disabled while a single company or a hand-picked list is in use, and then
-        ' services are not filtered here. When it is enabled, a contact passes if at least one
-        ' checked service is also flagged on it.
-        If grpClientServices.Enabled Then
+        ' services are not filtered here. When it is enabled and a service is checked, a contact
+        ' passes if at least one checked service is also flagged on it.
+        If grpClientServices.Enabled AndAlso grpClientServices.Controls.OfType(Of CheckBox)().Any(Function(c) c.Checked) Then
             query = From item In query Where _
                     (csAccounting.Checked And item.AccountingLabel) Or _
                     (csEstimates.Checked And item.EstimateLabel) Or _
@@ -859,7 +870,7 @@ Public Class PrintContactFormLetters
         If filterProfession.SelectedIndex <> -1 Then
             query = From item In query Where item.ProfessionID = filterProfession.SelectedValue
         End If
-        If grpClientServices.Enabled Then
+        If grpClientServices.Enabled AndAlso grpClientServices.Controls.OfType(Of CheckBox)().Any(Function(c) c.Checked) Then
             query = From item In query Where _
                     (csAccounting.Checked And item.AccountingLabel) Or _
                     (csEstimates.Checked And item.EstimateLabel) Or _

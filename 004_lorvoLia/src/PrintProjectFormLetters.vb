@@ -166,17 +166,9 @@ Public Class PrintProjectFormLetters
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
         ' Clear filters
-        cboCompanyName.SelectedIndex = -1
+        Utility.ClearSelection(cboCompanyName, cboContactType, cboEntityType, cboProject, cboProjectStaff, cboStatus, cboStatusStaff, cboYear)
         ' Re-enabling the company box and emptying ContactList lets the next run rebuild the
         ' contact list from the company choice or the default.
-        cboContactType.SelectedIndex = -1
-        cboEntityType.SelectedIndex = -1
-        cboProject.SelectedIndex = -1
-        cboProjectStaff.SelectedIndex = -1
-        cboStatus.SelectedIndex = -1
-        cboStatusStaff.SelectedIndex = -1
-        cboYear.SelectedIndex = -1
-
         cboCompanyName.Enabled = True
         ContactList.Clear()
     End Sub
@@ -197,7 +189,7 @@ Public Class PrintProjectFormLetters
 
         ' While picked contacts exist, the company box is cleared and disabled. A selected company
         ' replaces ContactList in GetFormLetters and GetLabels, which would discard the picks.
-        cboCompanyName.SelectedIndex = -1
+        Utility.ClearSelection(cboCompanyName)
 
         If ContactList.Count = 0 Then
             cboCompanyName.Enabled = True

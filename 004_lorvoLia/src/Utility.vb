@@ -291,4 +291,16 @@ Module Utility
 
 #End Region
 
+    ''' <summary>
+    ''' Leaves bound combo boxes with nothing selected. A bound box on a later row that is set to
+    ''' -1 once lands on row 0 (its position in the list cannot go before the first row), so each
+    ''' is set twice.
+    ''' </summary>
+    Public Sub ClearSelection(ByVal ParamArray Boxes() As ComboBox)
+        For Each box As ComboBox In Boxes
+            box.SelectedIndex = -1
+            box.SelectedIndex = -1
+        Next
+    End Sub
+
 End Module

@@ -79,9 +79,9 @@ Public Class PrintScreenTests
     Public Sub TheProjectScreenPrintsTheLetterForTheCompanysProject()
         Dim name As String = "Proj " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim contactID As Integer = NewContact(name)
-        Run("INSERT INTO tblProject (fldProjectContactID, fldProjectYear, fldProjectCompleted) VALUES (@c, 2025, 0)", "@c", contactID)
+        Run("INSERT INTO tblProject (fldProjectContactID, fldProjectYear, fldProjectCompleted, fldProjectDueDate) VALUES (@c, 2025, 0, '2026-04-15')", "@c", contactID)
         Dim title As String = "Engagement " & Guid.NewGuid().ToString("N").Substring(0, 8)
-        NewLetter(3, title, "Your <<ProjectYear>> return, <<ProjectClient>>.")
+        NewLetter(3, title, "Your <<ProjectYear>> return, <<ProjectClient>>, is due in <<ProjectDueDateMonth>>.")
         Using screen As New PrintProjectFormLetters()
             screen.Show()
             For Each filter As ComboBox In {screen.cboStatusStaff, screen.cboStatus, screen.cboProjectStaff, screen.cboYear, screen.cboProject, screen.cboEntityType, screen.cboContactType}
@@ -90,7 +90,113 @@ Public Class PrintScreenTests
             screen.cboCompanyName.SelectedValue = contactID
             screen.cboFormLetter.SelectedIndex = screen.cboFormLetter.Items.Cast(Of LinqLayer.FormLetter)().ToList().FindIndex(Function(l) l.Title = title)
             screen.optStandardLetter.Checked = True
-            Assert.Contains("Your 2025 return, " & name & ".", Printed(Sub() screen.cmdPrint.PerformClick()))
+            Assert.Contains("Your 2025 return, " & name & ", is due in April.", Printed(Sub() screen.cmdPrint.PerformClick()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheProjectScreensClearFiltersLeavesEveryFilterUnset()
+        Using screen As New PrintProjectFormLetters()
+            screen.Show()
+            Assert.Equal(-1, screen.cboCompanyName.SelectedIndex)
+            screen.cboCompanyName.SelectedIndex = 2
+            screen.cboContactType.SelectedIndex = screen.cboContactType.Items.Count - 1
+            screen.cmdClear.PerformClick()
+            Assert.Equal(-1, screen.cboCompanyName.SelectedIndex)
+            Assert.Equal(-1, screen.cboContactType.SelectedIndex)
+        End Using
+    End Sub
+
+    ''' <summary>A contact screen, as it opens, on the standard letter of this title.</summary>
+    Private Shared Function ContactScreenOn(ByVal title As String) As PrintContactFormLetters
+        Dim screen As New PrintContactFormLetters()
+        screen.Show()
+        screen.cboFormLetter.SelectedIndex = screen.cboFormLetter.Items.Cast(Of LinqLayer.FormLetter)().ToList().FindIndex(Function(l) l.Title = title)
+        screen.optPrintStandard.Checked = True
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub TheContactScreenOpensUnfilteredAndHandPickedContactsReplaceTheCompany()
+        Dim first As String = "Pick " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim second As String = "Pick " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim firstID As Integer = NewContact(first)
+        Dim secondID As Integer = NewContact(second)
+        Dim title As String = "Picked " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        NewLetter(2, title, "Hello <<CompanyName>>.")
+        Using screen As PrintContactFormLetters = ContactScreenOn(title)
+            Assert.Equal(-1, screen.filterCompanyName.SelectedIndex)
+            Assert.True(screen.grpClientServices.Enabled)
+            screen.filterCompanyName.SelectedValue = firstID
+            Dialogs.WhenShown(Of SelectClients)(Sub(d)
+                                                   d.lstContacts.SelectedItem = d.lstContacts.Items.Cast(Of LinqLayer.ContactName)().First(Function(n) n.ContactID = secondID)
+                                                   d.cmdAdd.PerformClick()
+                                                   d.lstSelected.SelectedItem = d.lstSelected.Items.Cast(Of LinqLayer.Contact)().First(Function(c) c.ContactID = firstID)
+                                                   d.cmdRemove.PerformClick()
+                                                   d.cmdClose.PerformClick()
+                                               End Sub)
+            screen.cmdFilterCompany.PerformClick()
+            Assert.Equal(-1, screen.filterCompanyName.SelectedIndex)
+            Dim text As String = Printed(Sub() screen.cmdPrint.PerformClick())
+            Assert.Contains("Hello " & second & ".", text)
+            Assert.DoesNotContain(first, text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithNoServiceTickedAllContactsGetTheLetter()
+        Dim name As String = "Every " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        NewContact(name)
+        Dim title As String = "All " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        NewLetter(2, title, "Season's greetings, <<CompanyName>>.")
+        Using screen As PrintContactFormLetters = ContactScreenOn(title)
+            Dialogs.Answer("Yes")
+            Assert.Contains("Season's greetings, " & name & ".", Printed(Sub() screen.cmdPrint.PerformClick()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StandardLettersAreEmailedThroughOutlook()
+        Dim name As String = "Mail " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim contactID As Integer = NewContact(name)
+        Run("UPDATE tblContacts SET fldEmailAddress = 'client@example.com' WHERE fldContactID = @c", "@c", contactID)
+        Dim title As String = "Notice " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        NewLetter(2, title, "Your documents are ready, <<CompanyName>>.")
+        Dim outbox As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Outbox")
+        Directory.CreateDirectory(outbox)
+        Dim before As New HashSet(Of String)(Directory.GetFiles(outbox))
+        Using screen As PrintContactFormLetters = ContactScreenOn(title)
+            screen.filterCompanyName.SelectedValue = contactID
+            Dialogs.Answer("OK", "Yes", "OK")
+            screen.cmdEmail.PerformClick()
+        End Using
+        Dim sent As String = File.ReadAllText(Directory.GetFiles(outbox).Single(Function(f) Not before.Contains(f)))
+        Assert.Contains("client@example.com", sent)
+        Assert.Contains("Your documents are ready, " & name & ".", sent)
+    End Sub
+
+    <Fact>
+    Public Sub TheAppointmentScreenStartsOnEveryStaffAndContactAndPrintsTheDateLine()
+        Dim name As String = "Visit " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim contactID As Integer = NewContact(name)
+        Run("INSERT INTO tblSchedule (fldScheduleContactID, fldScheduleEmployeeID, fldScheduleDate) VALUES (@c, 1, @d)", "@c", contactID, "@d", Date.Today.AddDays(1))
+        Dim title As String = "Visit " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        NewLetter(1, title, "See you soon, <<ContactName>>.")
+        Using screen As New PrintAppointmentFormLetters()
+            screen.Show()
+            Assert.Equal(-1, screen.cboStaff.SelectedIndex)
+            Assert.Equal(-1, screen.cboCompanyName.SelectedIndex)
+            screen.cboFormLetterSelection.SelectedIndex = screen.cboFormLetterSelection.Items.Cast(Of LinqLayer.FormLetter)().ToList().FindIndex(Function(l) l.Title = title)
+            screen.dtpPrintAsDate.Value = New Date(2026, 7, 4)
+            Dim text As String = Printed(Sub() screen.cmdPrint.PerformClick())
+            Assert.Contains("July 4, 2026", text)
+            Assert.Contains("See you soon, " & name & ".", text)
+            Assert.True(screen.cmdEmail.Visible)
+            screen.optPrintWindow.Checked = True
+            Assert.False(screen.cmdEmail.Visible)
+            screen.cboStaff.SelectedIndex = screen.cboStaff.Items.Count - 1
+            screen.cmdClear.PerformClick()
+            Assert.Equal(-1, screen.cboStaff.SelectedIndex)
         End Using
     End Sub
 End Class

@@ -1,6 +1,6 @@
 // Stand-in for the third-party rich text editor control: a WinForms RichTextBox with the members
 // the letter editor calls. The toolbar switches (bullets, file menu, insert image) are kept but
-// there is no toolbar.
+// there is no toolbar. Until the text is edited, GetCurrentRTF gives back the RTF it was given.
 using System.Windows.Forms;
 
 namespace RichTextEditor
@@ -8,6 +8,7 @@ namespace RichTextEditor
     public class RichEditor : UserControl
     {
         private readonly RichTextBox box = new RichTextBox { Dock = DockStyle.Fill };
+        private string given, loaded; // the RTF set last, and the box's own RTF of it
 
         public RichEditor()
         {
@@ -21,16 +22,20 @@ namespace RichTextEditor
         public void SetCurrentRTF(string rtf)
         {
             box.Rtf = rtf;
+            given = rtf;
+            loaded = box.Rtf;
         }
 
         public void SetCurrentText(string text)
         {
             box.Text = text;
+            given = null;
         }
 
         public string GetCurrentRTF()
         {
-            return box.Rtf;
+            string rtf = box.Rtf;
+            return given != null && rtf == loaded ? given : rtf;
         }
 
         /// <summary>Types the text in at the caret, replacing any selection.</summary>

@@ -392,7 +392,7 @@ Public Class HomeEditorForm
     Private Sub GetProjectFormLetters()
         Me.Visible = False
 
-        If ProjectFormLetterForm Is Nothing Then
+        If ProjectFormLetterForm Is Nothing OrElse ProjectFormLetterForm.IsDisposed Then
             ProjectFormLetterForm = New PrintProjectFormLetters
         End If
 

@@ -111,6 +111,10 @@ Public Class EditorTests
             Assert.False(editor.Visible)
             Application.OpenForms.OfType(Of PrintProjectFormLetters)().Single().Close()
             Assert.True(editor.Visible)
+            editor.cmdPrint.PerformClick()
+            Dim again As PrintProjectFormLetters = Application.OpenForms.OfType(Of PrintProjectFormLetters)().Single()
+            Assert.True(again.Visible)
+            again.Hide()
         Finally
             Utility.CloseOnEditorOnly = False
         End Try

@@ -28,9 +28,6 @@ Public Class PrintAppointmentFormLetters
         FormLetterSource.DataSource = (From i In FormLetters Order By i.Title).ToList()
         EmployeeSource.DataSource = New LinqLayer.EmployeeManager(True)
         ContactSource.DataSource = (From i In New LinqLayer.ContactNameManager(True) Order By i.Name).ToList()
-        ' No staff or contact selected means appointments of every staff member and contact.
-        cboStaff.SelectedIndex = -1
-        cboCompanyName.SelectedIndex = -1
         dtpFrom.Value = Date.Today
         dtpTo.Value = Date.Today.AddDays(7)
         optPrintStandard.Checked = True
@@ -38,9 +35,12 @@ Public Class PrintAppointmentFormLetters
     End Sub
 #End Region
 #Region " Form Load Event "
-    Private Sub PrintAppointmentFormLetters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' Showing the form binds the staff and contact boxes again, and they select their first
-        ' row: every staff member and contact is the starting choice, as set above.
+    ''' <summary>
+    ''' No staff or contact selected means appointments of every staff member and contact. Showing
+    ''' the form binds the two boxes and they select their first row, so this runs on Load as
+    ''' well as on Clear Filters.
+    ''' </summary>
+    Private Sub ClearFilters(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load, cmdClear.Click
         Utility.ClearSelection(cboStaff, cboCompanyName)
     End Sub
 #End Region
@@ -103,10 +103,6 @@ Public Class PrintAppointmentFormLetters
         EditorForm.Show()
         EditorForm.Opacity = 1
         Me.Close()
-    End Sub
-
-    Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
-        Utility.ClearSelection(cboStaff, cboCompanyName)
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click

@@ -131,10 +131,15 @@ Public Class HomeEditorForm
             cmdNewLetter.Enabled = True
             Dim LetterType As Integer = cboLetterTypes.SelectedIndex
             LetterList = New LinqLayer.FormLetterManager(CType(LetterType, LinqLayer.FormLetter.Form_Letter_Type))
+            ' Rebinding to a list shorter than the position throws (seen under Mono), so the
+            ' position is first kept within the new list.
+            FormLetterManagerBindingSource.Position = Math.Min(FormLetterManagerBindingSource.Position, LetterList.Count - 1)
             ' Letters are ordered by Title. Positions in this binding source, and the index handed
             ' to the print screens, refer to this order.
             FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title).ToList()
             FormLetterManagerBindingSource.ResetBindings(False)
+            ' The rebound box selects nothing (seen under Mono); it is set to the letter shown.
+            cboLetters.SelectedIndex = FormLetterManagerBindingSource.Position
 
             ' FieldList holds only the merge fields of this letter type. The ReplaceMergeField
             ' functions replace only the tokens in this list.
@@ -180,6 +185,7 @@ Public Class HomeEditorForm
         FormLetterManagerBindingSource.ResetBindings(False)
         FormLetterManagerBindingSource.MoveFirst()
         For i = 1 To myIndex : FormLetterManagerBindingSource.MoveNext() : Next
+        cboLetters.SelectedIndex = FormLetterManagerBindingSource.Position
 
     End Sub
 
@@ -248,8 +254,9 @@ Public Class HomeEditorForm
         Dim myCurrentID As Integer = 0
         Dim myTimeOut As Integer = 0
 
-        ' This stops when the current item's ID equals the new letter's ID, or gives up on the
-        ' 50th pass.
+        ' This walks from the first item and stops when the current item's ID equals the new
+        ' letter's ID, or gives up on the 50th pass.
+        FormLetterManagerBindingSource.MoveFirst()
         While myCurrentID <> NewLetter.FormLetterID
             myTimeOut += 1
             If myTimeOut = 50 Then Exit While
@@ -257,7 +264,9 @@ Public Class HomeEditorForm
             If myCurrentLetter IsNot Nothing Then
                 myCurrentID = myCurrentLetter.FormLetterID
             End If
+            If myCurrentID <> NewLetter.FormLetterID Then FormLetterManagerBindingSource.MoveNext()
         End While
+        cboLetters.SelectedIndex = FormLetterManagerBindingSource.Position
 
     End Sub
 
@@ -274,8 +283,10 @@ Public Class HomeEditorForm
         If MyResponse = MsgBoxResult.No Then Return
         LetterList.Delete(currentLetter)
         LetterList = New LinqLayer.FormLetterManager(cboLetterTypes.SelectedIndex)
+        FormLetterManagerBindingSource.Position = Math.Min(FormLetterManagerBindingSource.Position, LetterList.Count - 1)
         FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title).ToList()
         FormLetterManagerBindingSource.MovePrevious()
+        cboLetters.SelectedIndex = FormLetterManagerBindingSource.Position
     End Sub
 
     Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click

@@ -335,7 +335,7 @@ Public Class PrintContactFormLetters
 #End Region
 #Region " Service Selection Logic "
     ' Disable and select the Company Name when ever a SERVICE is selected
-    ' restore the Company name when ever no SERVICES are selected.
+    ' restore the Company name, and drop the contacts the SERVICES chose, when ever no SERVICES are selected.
     Private Sub ClientServiceSelectionChanged() Handles csAccounting.CheckedChanged, csEstimates.CheckedChanged, csMarketing.CheckedChanged, csOrganizer.CheckedChanged, csPayroll.CheckedChanged, csPersonal.CheckedChanged, csSalesTax.CheckedChanged, csTax.CheckedChanged, csUD1.CheckedChanged, csUD2.CheckedChanged, csUD3.CheckedChanged, csUD4.CheckedChanged, csUD5.CheckedChanged, csUD6.CheckedChanged, csUD7.CheckedChanged, csUD8.CheckedChanged
 
         Dim isChecked As Boolean = False
@@ -415,6 +415,7 @@ Public Class PrintContactFormLetters
         Else
             filterCompanyName.Enabled = True
             cmdFilterCompany.Enabled = True
+            ContactList.Clear()
         End If
     End Sub
 #End Region

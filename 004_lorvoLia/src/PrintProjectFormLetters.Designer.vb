@@ -305,7 +305,7 @@ Partial Class PrintProjectFormLetters
         '
         'cboStatusStaff
         '
-        Me.cboStatusStaff.DataSource = Me.EmployeeManagerBindingSource
+        Me.cboStatusStaff.DataSource = Me.StatusEmployeeSource
         Me.cboStatusStaff.DisplayMember = "FullName"
         Me.cboStatusStaff.FormattingEnabled = True
         Me.cboStatusStaff.Location = New System.Drawing.Point(96, 187)

@@ -88,6 +88,8 @@ Public Class PrintProjectFormLetters
 
         FormLetterManagerBindingSource.DataSource = (From item As FormLetter In FormLetters() _
                                                     Order By item.Title).ToList()
+        ' The box bound here selects nothing though it shows the first letter (seen under Mono).
+        cboFormLetter.SelectedIndex = FormLetterManagerBindingSource.Position
 
 
         ' Offers the current year minus 15 through the current year plus 10, 26 entries in all.
@@ -542,6 +544,10 @@ Public Class PrintProjectFormLetters
                 If p.Completed And Not chkCompleted.Checked Then
                     Continue For
                 End If
+                ' Filter on the status staff
+                If Not InFilter(p) Then
+                    Continue For
+                End If
 
 
                 ' Filter on contact selections
@@ -743,6 +749,10 @@ Public Class PrintProjectFormLetters
 
                 ' Validate Project Completion
                 If p.Completed And Not chkCompleted.Checked Then
+                    Continue For
+                End If
+                ' Filter on the status staff
+                If Not InFilter(p) Then
                     Continue For
                 End If
 

@@ -25,9 +25,9 @@ Public Class FormLetterLHSG
         Return Text(row("CompanyName")) & vbCrLf & address
     End Function
 
+    ''' <summary>The letter below the letterhead; Print Address Section puts the address in the body.</summary>
     Friend Shared Function Letter(ByVal row As DataRow) As String
-        Return Recipient(row) & vbCrLf & vbCrLf &
-            Text(row("Body")) & vbCrLf & vbCrLf & Text(row("Signature")) & vbCrLf & Text(row("EmployeeName")) &
+        Return Text(row("Body")) & vbCrLf & vbCrLf & Text(row("Signature")) & vbCrLf & Text(row("EmployeeName")) &
             If(Text(row("Footer")) = "", "", vbCrLf & vbCrLf & Text(row("Footer")))
     End Function
 

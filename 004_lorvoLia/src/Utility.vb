@@ -292,14 +292,16 @@ Module Utility
 #End Region
 
     ''' <summary>
-    ''' Leaves bound combo boxes with nothing selected. A bound box on a later row that is set to
-    ''' -1 once lands on row 0 (its position in the list cannot go before the first row), so each
-    ''' is set twice.
+    ''' Leaves bound combo boxes with nothing selected and nothing shown. A bound box on a later row
+    ''' that is set to -1 once lands on row 0 (its position in the list cannot go before the first
+    ''' row), so each is set twice; a box bound while its form was showing keeps its first row's
+    ''' text with nothing selected (seen under Mono), so the text is emptied too.
     ''' </summary>
     Public Sub ClearSelection(ByVal ParamArray Boxes() As ComboBox)
         For Each box As ComboBox In Boxes
             box.SelectedIndex = -1
             box.SelectedIndex = -1
+            box.Text = ""
         Next
     End Sub
 

@@ -18,20 +18,22 @@ Public Class EditorTests
     End Function
 
     <Fact>
-    Public Sub ANewLetterIsSavedAndPrintOpensTheAppointmentScreenOnIt()
-        Dim countNew As Func(Of Integer) = Function() CInt(PrintScreenTests.Run("SELECT COUNT(*) FROM tblFormLetters WHERE fldFormLetterType = 1 AND fldFormLetterTitle = '(Insert Title Here)'"))
-        Dim before As Integer = countNew()
+    Public Sub ANewLetterBecomesTheShownLetterAndPrintOpensTheAppointmentScreenOnIt()
+        NewLetter(1, "Zed " & Guid.NewGuid().ToString("N").Substring(0, 8), "{\rtf1\ansi Last in the list.\par}")
         Dim editor As New HomeEditorForm()
         editor.Show()
         editor.cboLetterTypes.SelectedIndex = 1
+        editor.cboLetters.SelectedIndex = editor.cboLetters.Items.Count - 1
         editor.cmdNewLetter.PerformClick()
-        Assert.Equal(before + 1, countNew())
+        Dim newID As Integer = CInt(PrintScreenTests.Run("SELECT MAX(fldFormLetterID) FROM tblFormLetters WHERE fldFormLetterType = 1 AND fldFormLetterTitle = '(Insert Title Here)'"))
+        Assert.Equal(newID, DirectCast(editor.FormLetterManagerBindingSource.Current, LinqLayer.FormLetter).FormLetterID)
+        Assert.Equal(newID, DirectCast(editor.cboLetters.SelectedItem, LinqLayer.FormLetter).FormLetterID)
 
         editor.cmdPrint.PerformClick()
         Dim screen As PrintAppointmentFormLetters = Application.OpenForms.OfType(Of PrintAppointmentFormLetters)().Single()
         Assert.True(screen.Visible)
         Assert.Same(editor, screen.EditorForm)
-        Assert.Equal(editor.cboLetters.SelectedIndex, screen.cboFormLetterSelection.SelectedIndex)
+        Assert.Equal(newID, DirectCast(screen.cboFormLetterSelection.SelectedItem, LinqLayer.FormLetter).FormLetterID)
         screen.Hide()
     End Sub
 

@@ -48,7 +48,7 @@ Public Class PrintScreenTests
             screen.optPrintStandard.Checked = True
             Dim text As String = Printed(Sub() screen.cmdPrint.PerformClick())
             Assert.Contains("Thank you, " & name & ".", text)
-            Assert.Contains("Dayton, OH 45402", text)
+            Assert.Equal(2, text.Split({"Dayton, OH 45402"}, StringSplitOptions.None).Length) ' the address once, from Print Address Section
             Assert.Contains("My Company", text)
             screen.optPrint5160.Checked = True
             Assert.Contains("9 Oak Road", Printed(Sub() screen.cmdPrint.PerformClick()))
@@ -84,9 +84,6 @@ Public Class PrintScreenTests
         NewLetter(3, title, "Your <<ProjectYear>> return, <<ProjectClient>>, is due in <<ProjectDueDateMonth>>.")
         Using screen As New PrintProjectFormLetters()
             screen.Show()
-            For Each filter As ComboBox In {screen.cboStatusStaff, screen.cboStatus, screen.cboProjectStaff, screen.cboYear, screen.cboProject, screen.cboEntityType, screen.cboContactType}
-                filter.SelectedIndex = -1
-            Next
             screen.cboCompanyName.SelectedValue = contactID
             screen.cboFormLetter.SelectedIndex = screen.cboFormLetter.Items.Cast(Of LinqLayer.FormLetter)().ToList().FindIndex(Function(l) l.Title = title)
             screen.optStandardLetter.Checked = True
@@ -95,10 +92,37 @@ Public Class PrintScreenTests
     End Sub
 
     <Fact>
+    Public Sub TheStatusStaffFilterKeepsOnlyProjectsWhoseCurrentStatusIsTheirs()
+        Dim name As String = "Status " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim contactID As Integer = NewContact(name)
+        Dim descID As Integer = CInt(Run("INSERT INTO valtblProjectStatuses (fldProjectStatusDesc) VALUES ('Review'); SELECT CONVERT(Int, SCOPE_IDENTITY())"))
+        For Each yearAndStaff In {({2021, 2}), ({2022, 1}), ({2023, 0})}
+            Dim projectID As Integer = CInt(Run("INSERT INTO tblProject (fldProjectContactID, fldProjectYear, fldProjectCompleted, fldProjectCurrentStatusID) VALUES (@c, @y, 0, @d); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@c", contactID, "@y", yearAndStaff(0), "@d", descID))
+            If yearAndStaff(1) = 0 Then Continue For ' no status
+            Dim statusID As Integer = CInt(Run("INSERT INTO tblProjectStatus (fldProjectID, fldStatusDescriptionID, fldEmployeeID) VALUES (@p, @d, @e); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@p", projectID, "@d", descID, "@e", yearAndStaff(1)))
+            Run("INSERT INTO tblProjectStatusRelations (fldProjectID, fldProjectStatusID) VALUES (@p, @s)", "@p", projectID, "@s", statusID)
+        Next
+        Dim title As String = "Status " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        NewLetter(3, title, "Return <<ProjectYear>>.")
+        Using screen As New PrintProjectFormLetters()
+            screen.Show()
+            screen.cboCompanyName.SelectedValue = contactID
+            screen.cboStatusStaff.SelectedValue = 1
+            Assert.Equal(-1, screen.cboProjectStaff.SelectedIndex)
+            screen.cboFormLetter.SelectedIndex = screen.cboFormLetter.Items.Cast(Of LinqLayer.FormLetter)().ToList().FindIndex(Function(l) l.Title = title)
+            Dim text As String = Printed(Sub() screen.cmdPrint.PerformClick())
+            Assert.Contains("Return 2022.", text)
+            Assert.DoesNotContain("Return 2021.", text)
+            Assert.DoesNotContain("Return 2023.", text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheProjectScreensClearFiltersLeavesEveryFilterUnset()
         Using screen As New PrintProjectFormLetters()
             screen.Show()
             Assert.Equal(-1, screen.cboCompanyName.SelectedIndex)
+            Assert.Equal("", screen.cboCompanyName.Text)
             screen.cboCompanyName.SelectedIndex = 2
             screen.cboContactType.SelectedIndex = screen.cboContactType.Items.Count - 1
             screen.cmdClear.PerformClick()
@@ -147,9 +171,12 @@ Public Class PrintScreenTests
     Public Sub WithNoServiceTickedAllContactsGetTheLetter()
         Dim name As String = "Every " & Guid.NewGuid().ToString("N").Substring(0, 8)
         NewContact(name)
+        Run("UPDATE tblContacts SET fldTaxLabel = 1 WHERE fldContactID = @c", "@c", NewContact("Taxed " & Guid.NewGuid().ToString("N").Substring(0, 8)))
         Dim title As String = "All " & Guid.NewGuid().ToString("N").Substring(0, 8)
         NewLetter(2, title, "Season's greetings, <<CompanyName>>.")
         Using screen As PrintContactFormLetters = ContactScreenOn(title)
+            screen.csTax.Checked = True
+            screen.csTax.Checked = False
             Dialogs.Answer("Yes")
             Assert.Contains("Season's greetings, " & name & ".", Printed(Sub() screen.cmdPrint.PerformClick()))
         End Using

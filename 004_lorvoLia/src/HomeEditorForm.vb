@@ -134,8 +134,7 @@ Public Class HomeEditorForm
             ' Rebinding to a list shorter than the position throws (seen under Mono), so the
             ' position is first kept within the new list.
             FormLetterManagerBindingSource.Position = Math.Min(FormLetterManagerBindingSource.Position, LetterList.Count - 1)
-            ' Letters are ordered by Title. Positions in this binding source, and the index handed
-            ' to the print screens, refer to this order.
+            ' Letters are ordered by Title. Positions in this binding source refer to this order.
             FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title).ToList()
             FormLetterManagerBindingSource.ResetBindings(False)
             ' The rebound box selects nothing (seen under Mono); it is set to the letter shown.
@@ -228,6 +227,8 @@ Public Class HomeEditorForm
 
     Private Sub cmdNewLetter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewLetter.Click
 
+        ' The letter shown is saved before LetterList is replaced below.
+        Save()
         Dim NewLetter As LinqLayer.FormLetter = LetterList.AddNew()
         Using myText As New RichTextBox
             ' The type combo's index doubles as the Form_Letter_Type value (1 Appointment, 2
@@ -412,10 +413,9 @@ Public Class HomeEditorForm
         ProjectFormLetterForm.EditorForm = Me
         ProjectFormLetterForm.Show()
 
-        ' This picks the same position in the print screen's letter list. It relies on both lists
-        ' holding the same letters in the same Title order. Any failure, such as an index past its
-        ' item count, is ignored, and that screen keeps its own selection.
-        Try : ProjectFormLetterForm.cboFormLetter.SelectedIndex = cboLetters.SelectedIndex : Catch ex As Exception : End Try
+        ' This picks the letter shown in the print screen's letter list by its FormLetterID. Any
+        ' failure is ignored, and that screen keeps its own selection.
+        Try : ProjectFormLetterForm.cboFormLetter.SelectedValue = currentLetter.FormLetterID : Catch ex As Exception : End Try
 
     End Sub
 
@@ -435,7 +435,7 @@ Public Class HomeEditorForm
         ContactFormLetterForm.EditorForm = Me
         ContactFormLetterForm.Show()
 
-        Try : ContactFormLetterForm.cboFormLetter.SelectedIndex = cboLetters.SelectedIndex : Catch ex As Exception : End Try
+        Try : ContactFormLetterForm.cboFormLetter.SelectedValue = currentLetter.FormLetterID : Catch ex As Exception : End Try
 
     End Sub
 
@@ -455,7 +455,7 @@ Public Class HomeEditorForm
         AppointmentFormLetterForm.EditorForm = Me
         AppointmentFormLetterForm.Show()
 
-        Try : AppointmentFormLetterForm.cboFormLetterSelection.SelectedIndex = cboLetters.SelectedIndex : Catch ex As Exception : End Try
+        Try : AppointmentFormLetterForm.cboFormLetterSelection.SelectedValue = currentLetter.FormLetterID : Catch ex As Exception : End Try
 
     End Sub
 

@@ -290,6 +290,7 @@ Partial Class PrintAppointmentFormLetters
         Me.cboFormLetterSelection.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboFormLetterSelection.DataSource = Me.FormLetterSource
         Me.cboFormLetterSelection.DisplayMember = "Title"
+        Me.cboFormLetterSelection.ValueMember = "FormLetterID"
         Me.cboFormLetterSelection.Name = "cboFormLetterSelection"
         Me.cboFormLetterSelection.TabIndex = 24
         '

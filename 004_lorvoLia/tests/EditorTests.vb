@@ -19,16 +19,18 @@ Public Class EditorTests
 
     <Fact>
     Public Sub ANewLetterBecomesTheShownLetterAndPrintOpensTheAppointmentScreenOnIt()
-        NewLetter(1, "Zed " & Guid.NewGuid().ToString("N").Substring(0, 8), "{\rtf1\ansi Last in the list.\par}")
-        Dim editor As New HomeEditorForm()
-        editor.Show()
-        editor.cboLetterTypes.SelectedIndex = 1
-        editor.cboLetters.SelectedIndex = editor.cboLetters.Items.Count - 1
+        Dim title As String = "Zed " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim shownID As Integer = NewLetter(1, title, "{\rtf1\ansi Late in the list.\par}")
+        Dim editor As HomeEditorForm = EditorOn(1, title)
+        editor.rtbBody.InsertText("Charlie body text.")
         editor.cmdNewLetter.PerformClick()
+        Assert.Contains("Charlie body text.", CStr(PrintScreenTests.Run("SELECT fldFormLetterBody FROM tblFormLetters WHERE fldFormLetterID = @i", "@i", shownID)))
         Dim newID As Integer = CInt(PrintScreenTests.Run("SELECT MAX(fldFormLetterID) FROM tblFormLetters WHERE fldFormLetterType = 1 AND fldFormLetterTitle = '(Insert Title Here)'"))
         Assert.Equal(newID, DirectCast(editor.FormLetterManagerBindingSource.Current, LinqLayer.FormLetter).FormLetterID)
         Assert.Equal(newID, DirectCast(editor.cboLetters.SelectedItem, LinqLayer.FormLetter).FormLetterID)
 
+        editor.TextBox1.Text = "Zzz Last " & Guid.NewGuid().ToString("N").Substring(0, 8) ' sorts last, as the user retitles it
+        editor.TextBox1.DataBindings("Text").WriteValue()
         editor.cmdPrint.PerformClick()
         Dim screen As PrintAppointmentFormLetters = Application.OpenForms.OfType(Of PrintAppointmentFormLetters)().Single()
         Assert.True(screen.Visible)

@@ -121,6 +121,8 @@ Public Class HomeEditorForm
         If cboLetterTypes.SelectedIndex <= 0 Then
             If Not (LetterList Is Nothing) Then
                 LetterList.Clear()
+                ' The bound list is a copy of LetterList, so it is emptied too.
+                FormLetterManagerBindingSource.Clear()
                 FormLetterManagerBindingSource.ResetBindings(False)
             End If
             If Not (FieldList Is Nothing) Then
@@ -146,6 +148,9 @@ Public Class HomeEditorForm
             MergeFieldBindingSource.DataSource = (From FieldItem In FieldList Order By FieldItem.Description).ToList()
             MergeFieldBindingSource.ResetBindings(False)
         End If
+        ' An emptied list raises no CurrentChanged (seen under Mono), so the editor is set here
+        ' as for no letter.
+        If FormLetterManagerBindingSource.Count = 0 Then FormLetterManagerBindingSource_CurrentChanged(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub cmdInsertGraphic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdInsert.Click
@@ -288,6 +293,8 @@ Public Class HomeEditorForm
         FormLetterManagerBindingSource.DataSource = (From FormLetterItem In LetterList Order By FormLetterItem.Title).ToList()
         FormLetterManagerBindingSource.MovePrevious()
         cboLetters.SelectedIndex = FormLetterManagerBindingSource.Position
+        ' With the type's last letter gone no CurrentChanged is raised (seen under Mono).
+        If FormLetterManagerBindingSource.Count = 0 Then FormLetterManagerBindingSource_CurrentChanged(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click

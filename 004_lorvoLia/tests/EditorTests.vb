@@ -62,13 +62,22 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub ALetterIsDeletedAfterTheUserSaysYes()
+    Public Sub ALetterIsDeletedAfterTheUserSaysYesAndAnEmptiedListLeavesNothingToDelete()
         Dim title As String = "Drop " & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim id As Integer = NewLetter(2, title, "{\rtf1\ansi Old terms.\par}")
-        Dim editor As HomeEditorForm = EditorOn(2, title)
+        PrintScreenTests.Run("DELETE FROM tblFormLetters WHERE fldFormLetterType = 1") ' the type's only letter is the one deleted
+        Dim id As Integer = NewLetter(1, title, "{\rtf1\ansi Old terms.\par}")
+        NewLetter(2, title, "{\rtf1\ansi Kept.\par}")
+        Dim editor As HomeEditorForm = EditorOn(1, title)
         Dialogs.Answer("Yes")
         editor.cmdDelete.PerformClick()
         Assert.Equal(0, PrintScreenTests.Run("SELECT COUNT(*) FROM tblFormLetters WHERE fldFormLetterID = @i", "@i", id))
+        Assert.False(editor.cmdDelete.Enabled)
+        For Each type As Integer In {1, 0} ' a type with no letters, and the placeholder
+            editor.cboLetterTypes.SelectedIndex = 2
+            Assert.True(editor.cmdDelete.Enabled)
+            editor.cboLetterTypes.SelectedIndex = type
+            Assert.False(editor.cmdDelete.Enabled Or editor.cmdPrint.Enabled Or editor.GroupBox1.Enabled)
+        Next
         editor.Hide()
     End Sub
 

@@ -2,7 +2,6 @@ using System;
 using System.Windows.Forms;
 using System.Data;
 using System.IO;
-using System.Globalization;
 using System.Reflection;
 using Microsoft.Office.Interop.Excel;
 using LinqLayer;
@@ -115,19 +114,18 @@ namespace BusinessLayer
             try
             {
                 object filename = getFileSavePath();
-                CultureInfo culture = new CultureInfo("en-US");
                 // The folder is the save path cut at its last backslash; it is created first when
                 // missing, because SaveAs does not create folders.
                 if (Directory.Exists(getFileSavePath().Substring(0, getFileSavePath().LastIndexOf('\\'))))
                 {
-                    // The en-US culture is passed as the final argument so the save runs under a
-                    // fixed locale.
-                    ExcelApp.ActiveWorkbook.SaveAs(filename, XlFileFormat.xlOpenXMLWorkbook, oMissing, oMissing, oMissing, oMissing, XlSaveAsAccessMode.xlNoChange, oMissing, oMissing, oMissing, oMissing, culture);
+                    // The final Local argument is left at its default so the save does not use the
+                    // Excel UI locale.
+                    ExcelApp.ActiveWorkbook.SaveAs(filename, XlFileFormat.xlOpenXMLWorkbook, oMissing, oMissing, oMissing, oMissing, XlSaveAsAccessMode.xlNoChange, oMissing, oMissing, oMissing, oMissing, oMissing);
                 }
                 else
                 {
                     Directory.CreateDirectory(getFileSavePath().Substring(0, getFileSavePath().LastIndexOf('\\')));
-                    ExcelApp.ActiveWorkbook.SaveAs(filename, XlFileFormat.xlOpenXMLWorkbook, oMissing, oMissing, oMissing, oMissing, XlSaveAsAccessMode.xlNoChange, oMissing, oMissing, oMissing, oMissing, culture);
+                    ExcelApp.ActiveWorkbook.SaveAs(filename, XlFileFormat.xlOpenXMLWorkbook, oMissing, oMissing, oMissing, oMissing, XlSaveAsAccessMode.xlNoChange, oMissing, oMissing, oMissing, oMissing, oMissing);
                 }
                   DirectoryInfo di = new DirectoryInfo(getFileSavePath().Substring(0, getFileSavePath().LastIndexOf("\\")));
                 string fileExt = string.Empty;

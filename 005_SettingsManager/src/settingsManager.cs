@@ -535,6 +535,7 @@ namespace SettingsManager
 			string CatTasks = TaskCategory;
 			string alert = AlertSound;
 			string message = MessageSound;
+			string balloon = BalloonSound;
 			string enableS = EnableSounds.ToString();
 			string messengerWidth = MessengerWidth.ToString();
 			string messengerHeight = MessengerHeight.ToString();
@@ -555,6 +556,7 @@ namespace SettingsManager
 			key.SetValue("TaskCategory", CatTasks);
 			key.SetValue("AlertSound", alert);
 			key.SetValue("MessageSound", message);
+			key.SetValue("BalloonSound", balloon);
 			key.SetValue("EnableSounds", enableS);
 			key.SetValue("MessengerWidth", messengerWidth);
 			key.SetValue("MessengerHeight", messengerHeight);

@@ -25,12 +25,15 @@ namespace SettingsManager.Tests
             settings.RemindersDelay = 10;
             settings.ContactDetail = settingsManager.SyncDetail.Full;
             settings.ContactCategory = "Clients";
+            string balloon = "C:\\Sounds\\" + System.Guid.NewGuid().ToString("N") + ".wav";
+            settings.BalloonSound = balloon;
             settings.SaveSettings();
 
             settingsManager reloaded = new settingsManager();
             Assert.Equal(10, reloaded.RemindersDelay);
             Assert.Equal(settingsManager.SyncDetail.Full, reloaded.ContactDetail);
             Assert.Equal("Clients", reloaded.ContactCategory);
+            Assert.Equal(balloon, reloaded.BalloonSound);
         }
 
         [Fact]

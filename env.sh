@@ -6,7 +6,7 @@ export MONO_IOMAP=all
 mkdir -p out
 if ! (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null; then
   dotnet build stubs/SqlServer/SqlServer.csproj -nologo -v q -o out/sqlserver > out/sqlserver-build.log || { cat out/sqlserver-build.log; exit 1; }
-  nohup dotnet out/sqlserver/SqlServer.dll --data .data --schema 003_LinqLayer/src/Schema.sql > out/sqlserver.log 2>&1 &
+  nohup dotnet out/sqlserver/SqlServer.dll --data .data --schema LinqLayer/src/Schema.sql > out/sqlserver.log 2>&1 &
   for i in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.2; done
 fi
 python3 - <<'PY'

@@ -275,7 +275,7 @@ namespace SettingsManager
         {
             get
             {
-                return (string)nz((object)this._ContactCategory, (object)"");
+                return (string)nz(this._ContactCategory, "");
             }
             set
             {
@@ -287,7 +287,7 @@ namespace SettingsManager
         {
             get
             {
-                return (string)nz((object)this._ScheduleCategory, (object)"");
+                return (string)nz(this._ScheduleCategory, "");
             }
             set
             {
@@ -299,7 +299,7 @@ namespace SettingsManager
         {
             get
             {
-                return (string)nz((object)this._TaskCategory, (object)"");
+                return (string)nz(this._TaskCategory, "");
             }
             set
             {
@@ -323,7 +323,7 @@ namespace SettingsManager
         {
             get
             {
-                return (string)nz((object)this._BalloonSound, (object)"C:\\Program Files\\Office Tools\\fingrpop.wav");
+                return (string)nz(this._BalloonSound, "C:\\Program Files\\Office Tools\\fingrpop.wav");
             }
             set
             {
@@ -335,7 +335,7 @@ namespace SettingsManager
         {
             get
             {
-                return (string)nz((object)this._MessageSound, (object)"C:\\Program Files\\Office Tools\\doorbell.wav");
+                return (string)nz(this._MessageSound, "C:\\Program Files\\Office Tools\\doorbell.wav");
             }
             set
             {
@@ -347,7 +347,7 @@ namespace SettingsManager
         {
             get
             {
-                return (string)nz((object)this._AlertSound, (object)"C:\\Program Files\\Office Tools\\cuckoo.wav");
+                return (string)nz(this._AlertSound, "C:\\Program Files\\Office Tools\\cuckoo.wav");
             }
             set
             {
@@ -375,7 +375,7 @@ namespace SettingsManager
         {
             get
             {
-                return (int)nz((object)Convert.ToInt32(_MessengerWidth), (object)600);
+                return (int)nz(_MessengerWidth, 600);
             }
             set
             {
@@ -387,7 +387,7 @@ namespace SettingsManager
         {
             get
             {
-                return (int)nz((object)Convert.ToInt32(_MessengerHeight), (object)467);
+                return (int)nz(_MessengerHeight, 467);
             }
             set
             {
@@ -576,11 +576,11 @@ namespace SettingsManager
             RegistryKey registry = Registry.CurrentUser.OpenSubKey("Software\\Dormetro\\SecAttr");
             string catalog;
             
-            string server = (string)registry.GetValue("SQLServer", (object)"LocalHost");
+            string server = (string)registry.GetValue("SQLServer", "LocalHost");
             
-            catalog = (string)registry.GetValue("Database", (object)"OfficeToolsPro");
+            catalog = (string)registry.GetValue("Database", "OfficeToolsPro");
             
-            string instance = (string)registry.GetValue("Instance", (object)"DormetroSystems");
+            string instance = (string)registry.GetValue("Instance", "DormetroSystems");
             
             string userid =  (string)registry.GetValue("SQLUser", "sa");
             
@@ -615,7 +615,7 @@ namespace SettingsManager
             int employeeId = int.Parse((string)registry.GetValue("EmployeeID", "0"));
             // The order must match @p0 to @p8 in the UPDATE. The employee ID is last, for the
             // WHERE clause.
-            object[] objArray = new object[9]{(object)this.sqlBool(this.ShowForToDos), (object)this.sqlBool(this.ShowForCalls), (object)this.sqlBool(this.ShowForAppointments), (object)this.sqlBool(this.ShowForReviews), (object)this.sqlBool(this.ShowForDeadlines), (object)this.sqlBool(this.ShowForStatuses), (object)this.sqlBool(this.ShowForEstimates), (object)this.sqlBool(this.GoToEvent), (object)employeeId};
+            object[] objArray = new object[9]{this.sqlBool(this.ShowForToDos), this.sqlBool(this.ShowForCalls), this.sqlBool(this.ShowForAppointments), this.sqlBool(this.ShowForReviews), this.sqlBool(this.ShowForDeadlines), this.sqlBool(this.ShowForStatuses), this.sqlBool(this.ShowForEstimates), this.sqlBool(this.GoToEvent), employeeId};
             SqlCommand sqlCommand = new SqlCommand();
             sqlCommand.Connection = connection;
             sqlCommand.CommandType = CommandType.Text;

@@ -29,7 +29,7 @@ Public Class TimeCard
         EmployeeID = GetEmployeeID()
 
         'Default the invoice code ID
-        TimeCardTable.fldTimeCardInvoiceCodeID = 4
+        TimeCardTable.fldTimeCardInvoiceCodeID = UNASSIGNED
 
         'Added dates/times
         TimeCardTable.fldCreatedDate = DateTime.Now
@@ -47,7 +47,7 @@ Public Class TimeCard
         ' A missing invoice code gets the same default as a new entry. The record is flagged so
         ' that callers checking HasChanged treat the defaulted row as edited.
         If tcTable.fldTimeCardInvoiceCodeID Is Nothing Then
-            tcTable.fldTimeCardInvoiceCodeID = 4
+            tcTable.fldTimeCardInvoiceCodeID = UNASSIGNED
             HasChanged = True
         End If
 

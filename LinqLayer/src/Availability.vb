@@ -87,7 +87,7 @@ Public Class Availability
 
     Public Property AvailablilityBegin As Date
         Get
-            Return nz(_AvailabilityTable.fldBegin, 0)
+            Return nz(_AvailabilityTable.fldBegin, Date.MinValue)
         End Get
         Set(value As Date)
             _AvailabilityTable.fldBegin = value
@@ -96,7 +96,7 @@ Public Class Availability
 
     Public Property AvailabilityEnd As Date
         Get
-            Return nz(_AvailabilityTable.fldEnd, 0)
+            Return nz(_AvailabilityTable.fldEnd, Date.MinValue)
         End Get
         Set(value As Date)
             _AvailabilityTable.fldEnd = value
@@ -132,7 +132,7 @@ Public Class Availability
 
     Public Property BeginDate As Date
         Get
-            Return nz(_AvailabilityTable.fldBeginDate, 0)
+            Return nz(_AvailabilityTable.fldBeginDate, Date.MinValue)
         End Get
         Set(value As Date)
             _AvailabilityTable.fldBeginDate = value
@@ -141,7 +141,7 @@ Public Class Availability
 
     Public Property BeginTime As Date
         Get
-            Return nz(_AvailabilityTable.fldBeginTime, 0)
+            Return nz(_AvailabilityTable.fldBeginTime, Date.MinValue)
         End Get
         Set(value As Date)
             _AvailabilityTable.fldBeginTime = value
@@ -150,7 +150,7 @@ Public Class Availability
 
     Public Property EndDate As Date
         Get
-            Return nz(_AvailabilityTable.fldEndDate, 0)
+            Return nz(_AvailabilityTable.fldEndDate, Date.MinValue)
         End Get
         Set(value As Date)
             _AvailabilityTable.fldEndDate = value
@@ -159,7 +159,7 @@ Public Class Availability
 
     Public Property EndTime As Date
         Get
-            Return nz(_AvailabilityTable.fldEndTime, 0)
+            Return nz(_AvailabilityTable.fldEndTime, Date.MinValue)
         End Get
         Set(value As Date)
             _AvailabilityTable.fldEndTime = value
@@ -210,9 +210,9 @@ Public Class AvailabilityManager
     End Sub
 
     Sub New(EmployeeID As Integer)
-        ' Filters on entity type 2, which is Client in enEntityType, while the (Integer, Date)
-        ' overload uses 1, Staff.
-        For Each avail In From x In db.tblAvailabilities Where x.fldEntityTypeID = 2 And x.fldEntityID = EmployeeID Select x
+        ' Filters on entity type 1, which is Staff in enEntityType, as the (Integer, Date)
+        ' overload does.
+        For Each avail In From x In db.tblAvailabilities Where x.fldEntityTypeID = 1 And x.fldEntityID = EmployeeID Select x
             Me.Add(New Availability(avail))
         Next
     End Sub
@@ -298,6 +298,7 @@ Public Class AvailabilityManager
     Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
             If disposing Then
+                db.Dispose()
             End If
         End If
         Me.disposedValue = True

@@ -69,7 +69,7 @@ Public Class LookupListTests
             Assert.Empty(am)
         End Using
         Using am As New AvailabilityManager(entityID)
-            Assert.Equal(AvailabilityManager.enEntityType.Client, CType(am.Single().EntityTypeID, AvailabilityManager.enEntityType))
+            Assert.Equal(AvailabilityManager.enEntityType.Staff, CType(am.Single().EntityTypeID, AvailabilityManager.enEntityType))
         End Using
     End Sub
 

@@ -591,7 +591,10 @@ Public Class ContactNameManager
     Private disposedValue As Boolean = False
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
-
+            If disposing Then
+                db.Dispose()
+                conn.Dispose()
+            End If
         End If
         Me.disposedValue = True
     End Sub

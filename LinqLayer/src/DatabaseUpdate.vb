@@ -155,7 +155,7 @@ Public Class DatabaseUpdate
     End Function
 
     Private Function GetVersionTable() As DataTable
-        Dim sqlCom As New SqlCommand("SELECT * FROM tblDBVersion", sqlConn)
+        Dim sqlCom As New SqlCommand("SELECT * FROM tblDBVersion FOR XML AUTO, ROOT", sqlConn)
 
         Dim reader As XmlReader = sqlCom.ExecuteXmlReader()
         Dim result As New Data.DataSet
@@ -344,7 +344,7 @@ Public Class DatabaseUpdate
             Case FieldTypes.fType_Memo
                 result = "NVARCHAR(MAX)"
             Case 2
-                result = "BYTE"
+                result = "TINYINT"
             Case FieldTypes.fType_Integer
                 result = "SMALLINT"
             Case FieldTypes.fType_Long
@@ -354,7 +354,7 @@ Public Class DatabaseUpdate
             Case FieldTypes.fType_Double
                 result = "FLOAT"
             Case FieldTypes.fType_GUID
-                result = "GUID"
+                result = "UNIQUEIDENTIFIER"
             Case FieldTypes.fType_DateTime
                 result = "DATETIME"
             Case FieldTypes.fType_Currency
@@ -436,7 +436,7 @@ Public Class DatabaseUpdate
     End Function
 
     Private Function FieldIsNull(ByVal Table As String, ByVal Field As String, ByVal Where As String) As Boolean
-        Dim sqlStr As String = String.Format("SELECT IsNull({0},':-)' FROM {1} WHERE {2}", Field, Table, Where)
+        Dim sqlStr As String = String.Format("SELECT IsNull({0},':-)') FROM {1} WHERE {2}", Field, Table, Where)
         Dim sqlComm As New SqlCommand(sqlStr, sqlConn)
         Dim result As Object
         result = sqlComm.ExecuteScalar()

@@ -255,8 +255,9 @@ Public Class Document
                 ' Nothing means there is no icon to show: the file is absent or icon extraction
                 ' failed.
                 If Not fi.Exists Then Return Nothing
-                Dim ic As Drawing.Icon = Drawing.Icon.ExtractAssociatedIcon(fi.FullName)
-                Return ic.ToBitmap
+                Using ic As Drawing.Icon = Drawing.Icon.ExtractAssociatedIcon(fi.FullName)
+                    Return ic.ToBitmap
+                End Using
             Catch ex As Exception
                 Return Nothing
             End Try

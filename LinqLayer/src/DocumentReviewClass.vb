@@ -83,7 +83,7 @@ Public Class DocumentReview
 
     Public Property ReviewDate() As DateTime
         Get
-            Return nz(_DocumentReviewsTable.fldDate, 0)
+            Return nz(_DocumentReviewsTable.fldDate, DateTime.MinValue)
         End Get
         Set(ByVal value As DateTime)
             _DocumentReviewsTable.fldDate = value
@@ -92,7 +92,7 @@ Public Class DocumentReview
 
     Public Property Subject() As String
         Get
-            Return nz(_DocumentReviewsTable.fldSubject, 0)
+            Return nz(_DocumentReviewsTable.fldSubject, "")
         End Get
         Set(ByVal value As String)
             _DocumentReviewsTable.fldSubject = value
@@ -101,7 +101,7 @@ Public Class DocumentReview
 
     Public Property Notes() As String
         Get
-            Return nz(_DocumentReviewsTable.fldNotes, 0)
+            Return nz(_DocumentReviewsTable.fldNotes, "")
         End Get
         Set(ByVal value As String)
             _DocumentReviewsTable.fldNotes = value
@@ -284,6 +284,7 @@ Public Class DocumentReviewManager
             ' The activity is logged only after SubmitChanges returns. If the submit throws, no
             ' activity is created.
             CreateActivityListEvent(d)
+            d.HasChanged = False
         End If
     End Sub
 

@@ -214,11 +214,11 @@ Public Class DocumentViewer
 
 #Region " Setting Filters "
     ''' <summary>
-    ''' Runs on every FilterChanged. It reloads the contact's documents and then narrows them one
+    ''' Runs on every FilterChanged and SortStyleChanged. It reloads the contact's documents and then narrows them one
     ''' filter at a time, where 0 or "" means that filter is off. Setting two filters in a row
     ''' therefore reloads and redraws twice.
     ''' </summary>
-    Private Sub SetFilters() Handles Me.FilterChanged
+    Private Sub SetFilters() Handles Me.FilterChanged, Me.SortStyleChanged
         Documents = New DocumentManager(Me.ContactID)
 
         Dim LI As IEnumerable(Of Document)
@@ -294,9 +294,25 @@ Public Class DocumentViewer
 
     Private Sub CreateUIDisplay(ByVal Docs As List(Of Document))
 
-        ' The query is deferred, so the sort by file name runs on the worker thread when
+        ' The query is deferred, so the sort chosen by ViewSortStyle runs on the worker thread when
         ' DisplayDocuments enumerates it.
-        Dim SortedDocs = From x In Docs Order By x.FileName
+        Dim SortedDocs As System.Linq.IOrderedEnumerable(Of LinqLayer.Document)
+        Select Case _OrderBy
+            Case SortStyle.enFileType
+                SortedDocs = From x In Docs Order By x.FileExtension
+            Case SortStyle.enYear
+                SortedDocs = From x In Docs Order By x.Year
+            Case SortStyle.enProject
+                SortedDocs = From x In Docs Order By x.ProjectString
+            Case SortStyle.enCategory
+                SortedDocs = From x In Docs Order By x.CategoryString
+            Case SortStyle.enStaff
+                SortedDocs = From x In Docs Order By x.StaffString
+            Case SortStyle.enModDate
+                SortedDocs = From x In Docs Order By x.ModifiedDate
+            Case Else
+                SortedDocs = From x In Docs Order By x.FileName
+        End Select
         ' Stops a fill that is still running before starting a new one, so rows from the old list
         ' do not mix with the new list. The 500 ms pause gives the aborted thread time to stop
         ' before the panel is cleared on the UI thread.

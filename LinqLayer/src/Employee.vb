@@ -60,7 +60,7 @@ Public Class Employee
     End Property
     Property FirstName() As System.String
         Get
-            Return nz(_EmployeeTable.fldFirstName, 0)
+            Return nz(_EmployeeTable.fldFirstName, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -69,7 +69,7 @@ Public Class Employee
     End Property
     Property LastName() As System.String
         Get
-            Return nz(_EmployeeTable.fldLastName, 0)
+            Return nz(_EmployeeTable.fldLastName, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -78,7 +78,7 @@ Public Class Employee
     End Property
     Property Title() As System.String
         Get
-            Return nz(_EmployeeTable.fldTitle, 0)
+            Return nz(_EmployeeTable.fldTitle, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -87,7 +87,7 @@ Public Class Employee
     End Property
     Property EmailAddress() As System.String
         Get
-            Return nz(_EmployeeTable.fldEmailAddress, 0)
+            Return nz(_EmployeeTable.fldEmailAddress, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -96,7 +96,7 @@ Public Class Employee
     End Property
     Property HomePhone() As System.String
         Get
-            Return nz(_EmployeeTable.fldHomePhone, 0)
+            Return nz(_EmployeeTable.fldHomePhone, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -105,7 +105,7 @@ Public Class Employee
     End Property
     Property WorkPhone() As System.String
         Get
-            Return nz(_EmployeeTable.fldWorkPhone, 0)
+            Return nz(_EmployeeTable.fldWorkPhone, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -114,7 +114,7 @@ Public Class Employee
     End Property
     Property MobilePhone() As System.String
         Get
-            Return nz(_EmployeeTable.fldMobilePhone, 0)
+            Return nz(_EmployeeTable.fldMobilePhone, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -123,7 +123,7 @@ Public Class Employee
     End Property
     Property Fax() As System.String
         Get
-            Return nz(_EmployeeTable.fldFax, 0)
+            Return nz(_EmployeeTable.fldFax, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -132,7 +132,7 @@ Public Class Employee
     End Property
     Property Pager() As System.String
         Get
-            Return nz(_EmployeeTable.fldPager, 0)
+            Return nz(_EmployeeTable.fldPager, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -141,7 +141,7 @@ Public Class Employee
     End Property
     Property AddressLine1() As System.String
         Get
-            Return nz(_EmployeeTable.fldAddressLine1, 0)
+            Return nz(_EmployeeTable.fldAddressLine1, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -150,7 +150,7 @@ Public Class Employee
     End Property
     Property AddressLine2() As System.String
         Get
-            Return nz(_EmployeeTable.fldAddressLine2, 0)
+            Return nz(_EmployeeTable.fldAddressLine2, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -159,7 +159,7 @@ Public Class Employee
     End Property
     Property City() As System.String
         Get
-            Return nz(_EmployeeTable.fldCity, 0)
+            Return nz(_EmployeeTable.fldCity, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -168,7 +168,7 @@ Public Class Employee
     End Property
     Property State() As System.String
         Get
-            Return nz(_EmployeeTable.fldState, 0)
+            Return nz(_EmployeeTable.fldState, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -177,7 +177,7 @@ Public Class Employee
     End Property
     Property Zip() As System.String
         Get
-            Return nz(_EmployeeTable.fldZip, 0)
+            Return nz(_EmployeeTable.fldZip, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -186,7 +186,7 @@ Public Class Employee
     End Property
     Property LoginName() As System.String
         Get
-            Return nz(_EmployeeTable.fldLoginName, 0)
+            Return nz(_EmployeeTable.fldLoginName, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -195,7 +195,7 @@ Public Class Employee
     End Property
     Property SocialSecurityNum() As System.String
         Get
-            Return nz(_EmployeeTable.fldSocialSecurityNum, 0)
+            Return nz(_EmployeeTable.fldSocialSecurityNum, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -204,7 +204,7 @@ Public Class Employee
     End Property
     Property Birthdate() As System.DateTime
         Get
-            Return nz(_EmployeeTable.fldBirthdate, 0)
+            Return nz(_EmployeeTable.fldBirthdate, DateTime.MinValue)
         End Get
 
         Set(ByVal value As System.DateTime)
@@ -213,7 +213,7 @@ Public Class Employee
     End Property
     Property EmployeeNotes() As System.String
         Get
-            Return nz(_EmployeeTable.fldEmployeeNotes, 0)
+            Return nz(_EmployeeTable.fldEmployeeNotes, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -222,7 +222,7 @@ Public Class Employee
     End Property
     Property EmployeeHireDate() As System.DateTime
         Get
-            Return nz(_EmployeeTable.fldEmployeeHireDate, 0)
+            Return nz(_EmployeeTable.fldEmployeeHireDate, DateTime.MinValue)
         End Get
 
         Set(ByVal value As System.DateTime)
@@ -260,7 +260,7 @@ Public Class Employee
     End Property
     Property EmployeeLastReview() As System.DateTime
         Get
-            Return nz(_EmployeeTable.fldEmployeeLastReview, 0)
+            Return nz(_EmployeeTable.fldEmployeeLastReview, DateTime.MinValue)
         End Get
 
         Set(ByVal value As System.DateTime)
@@ -269,7 +269,7 @@ Public Class Employee
     End Property
     Property EmployeeSpouseName() As System.String
         Get
-            Return nz(_EmployeeTable.fldEmployeeSpouseName, 0)
+            Return nz(_EmployeeTable.fldEmployeeSpouseName, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -278,7 +278,7 @@ Public Class Employee
     End Property
     Property EmployeeSpouseWorkPhone() As System.String
         Get
-            Return nz(_EmployeeTable.fldEmployeeSpouseWorkPhone, 0)
+            Return nz(_EmployeeTable.fldEmployeeSpouseWorkPhone, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -314,7 +314,7 @@ Public Class Employee
     End Property
     Property DateLastEmployed() As System.DateTime
         Get
-            Return nz(_EmployeeTable.fldDateLastEmployed, 0)
+            Return nz(_EmployeeTable.fldDateLastEmployed, DateTime.MinValue)
         End Get
 
         Set(ByVal value As System.DateTime)
@@ -476,7 +476,7 @@ Public Class Employee
     End Property
     Property Initials() As System.String
         Get
-            Return nz(_EmployeeTable.fldInitials, 0)
+            Return nz(_EmployeeTable.fldInitials, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -530,8 +530,9 @@ Public Class Employee
     End Property
     Property SignatureGraphic() As System.Byte()
         Get
-            ' Unlike the other getters, this one does not go through nz. fldSignatureGraphic must
-            ' hold a value before it is read.
+            ' Unlike the other getters, this one does not go through nz. An empty
+            ' fldSignatureGraphic gives Nothing.
+            If _EmployeeTable.fldSignatureGraphic Is Nothing Then Return Nothing
             Return _EmployeeTable.fldSignatureGraphic.ToArray
         End Get
 
@@ -648,7 +649,7 @@ Public Class Employee
     End Property
     Property MiddleInitial() As System.String
         Get
-            Return nz(_EmployeeTable.fldMiddleInitial, 0)
+            Return nz(_EmployeeTable.fldMiddleInitial, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -1256,7 +1257,7 @@ Public Class Employee
     ''' </summary>
     Property FullName() As System.String
         Get
-            Return nz(_EmployeeTable.FullName, 0)
+            Return nz(_EmployeeTable.FullName, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -1265,7 +1266,7 @@ Public Class Employee
     End Property
     Property LastFirstName() As System.String
         Get
-            Return nz(_EmployeeTable.LastFirstName, 0)
+            Return nz(_EmployeeTable.LastFirstName, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -1434,7 +1435,7 @@ Public Class Employee
     End Property
     Property IPAddress() As System.String
         Get
-            Return nz(_EmployeeTable.fldIPAddress, 0)
+            Return nz(_EmployeeTable.fldIPAddress, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -1479,7 +1480,7 @@ Public Class Employee
     End Property
     Property StaffNumber() As System.String
         Get
-            Return nz(_EmployeeTable.fldStaffNumber, 0)
+            Return nz(_EmployeeTable.fldStaffNumber, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -1515,7 +1516,7 @@ Public Class Employee
     End Property
     Property QBListID() As System.String
         Get
-            Return nz(_EmployeeTable.fldQBListID, 0)
+            Return nz(_EmployeeTable.fldQBListID, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -1524,7 +1525,7 @@ Public Class Employee
     End Property
     Property QBEditSequence() As System.String
         Get
-            Return nz(_EmployeeTable.fldQBEditSequence, 0)
+            Return nz(_EmployeeTable.fldQBEditSequence, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -1551,7 +1552,7 @@ Public Class Employee
     End Property
     Property QBErrorDescription() As System.String
         Get
-            Return nz(_EmployeeTable.fldQBErrorDescription, 0)
+            Return nz(_EmployeeTable.fldQBErrorDescription, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -1605,7 +1606,7 @@ Public Class Employee
     End Property
     Property Audit() As System.String
         Get
-            Return nz(_EmployeeTable.fldAudit, 0)
+            Return nz(_EmployeeTable.fldAudit, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -1834,7 +1835,7 @@ Public Class Employee
     End Property
     Property ComputerName() As System.String
         Get
-            Return nz(_EmployeeTable.fldComputerName, 0)
+            Return nz(_EmployeeTable.fldComputerName, "")
         End Get
 
         Set(ByVal value As System.String)
@@ -2382,6 +2383,7 @@ Public Class Employee
                 Else
                     ' This reuses the stream opened on an earlier read. Each call builds a new
                     ' Image over that same stream.
+                    SignatureStream.Position = 0
                     Dim i As Image = Image.FromStream(SignatureStream)
                     Return i
                 End If
@@ -2419,7 +2421,8 @@ Public Class Employee
             ' and an image the getter built from it may no longer be readable.
             value.Save(myFile.FullName, System.Drawing.Imaging.ImageFormat.Png)
             ' The file is reopened and held open so later reads serve the saved image from this
-            ' stream. It stays locked against deletion until the setter runs again.
+            ' stream. It stays locked against deletion until the setter runs again or the
+            ' employee is disposed.
             SignatureStream = myFile.OpenRead
         End Set
     End Property
@@ -2454,7 +2457,9 @@ Public Class Employee
         ' GetValue returns 0 when the EmployeeID value is absent. A stored value is implicitly
         ' converted to Integer, so a numeric string converts and a non-numeric one throws
         ' InvalidCastException.
-        Return key.GetValue("EmployeeID", 0)
+        Using key
+            Return key.GetValue("EmployeeID", 0)
+        End Using
     End Function
 
     Public Function CreateEmployeeSignature() As System.Drawing.Image
@@ -2520,6 +2525,9 @@ Public Class Employee
         myGraphics.DrawString(name, nameFont, Brushes.Black, namePoint.X, namePoint.Y)
         myGraphics.DrawString(myTitle, infoFont, Brushes.Black, titlePoint.X, titlePoint.Y)
         myGraphics.DrawString(phone, infoFont, Brushes.Black, phonePoint.X, phonePoint.Y)
+        myGraphics.Dispose()
+        nameFont.Dispose()
+        infoFont.Dispose()
 
         Return myGraphicImage
     End Function
@@ -2538,9 +2546,10 @@ Public Class Employee
 
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
-        ' Only the table reference is cleared, whatever the value of disposing. Every field
-        ' property goes through EmployeeTable, so use them only before Dispose.
+        ' The signature stream is closed and the table reference is cleared, whatever the value of
+        ' disposing. Every field property goes through EmployeeTable, so use them only before Dispose.
         If Not Me.disposedValue Then
+            If SignatureStream IsNot Nothing Then SignatureStream.Close()
             EmployeeTable = Nothing
         End If
         ' The flag is set on every call. A second Dispose finds it already True and clears nothing

@@ -18,6 +18,16 @@ Public Class StaffAndListTests
     End Sub
 
     <Fact>
+    Public Sub AnEmployeesEmptyColumnsReadAsEmptyTextAndTheEarliestDate()
+        Dim id As Integer = CInt(Db.Run("INSERT INTO tblEmployees (fldFirstName) VALUES (@n); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@n", Unique("Temp")))
+        Using em As New EmployeeManager(id)
+            Dim emp As Employee = em.GetEmployee(id)
+            Assert.Equal("", emp.Title)
+            Assert.Equal(Date.MinValue, emp.EmployeeHireDate)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheUserIsAmongTheCurrentStaff()
         Using em As New EmployeeManager(True)
             Assert.Contains(em, Function(e) e.EmployeeID = 1)

@@ -79,6 +79,9 @@ Public Class EventLocationManager
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
+            If disposing AndAlso db IsNot Nothing Then
+                db.Dispose()
+            End If
         End If
         Me.disposedValue = True
     End Sub

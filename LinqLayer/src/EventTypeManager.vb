@@ -22,6 +22,7 @@ Public Class EventTypeManager
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
+            If disposing AndAlso db IsNot Nothing Then db.Dispose()
             Me.Clear()
         End If
         Me.disposedValue = True

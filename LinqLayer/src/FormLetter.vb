@@ -154,7 +154,8 @@ Public Class FormLetter
                     Return New Bitmap(1, 1)
                 Else
                     ' Later reads decode again from the stream kept open by the first read, not
-                    ' from a fresh open of the file.
+                    ' from a fresh open of the file, rewound to its start.
+                    ImageStream.Position = 0
                     Dim img As Image = Image.FromStream(ImageStream)
                     Return img
                 End If
@@ -251,6 +252,9 @@ Public Class FormLetter
                 cn.Close()
             Catch ex As Exception
                 MsgBox(ex.Message)
+            Finally
+                cm.Dispose()
+                cn.Dispose()
             End Try
 
         Catch ex As Exception
@@ -265,6 +269,10 @@ Public Class FormLetter
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
+            If disposing AndAlso ImageStream IsNot Nothing Then
+                ImageStream.Close()
+                ImageStream = Nothing
+            End If
         End If
         Me.disposedValue = True
     End Sub

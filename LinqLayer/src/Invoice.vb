@@ -64,7 +64,7 @@ Partial Public Class Invoice
         InvoiceTable = InvTable
         _LineItems = New TimeCardManager(Me)
         GetExpenseItems()
-        GetContactDefaults()
+        If InvoiceID = 0 Then GetContactDefaults()
     End Sub
 
     Public Property InvoiceID() As Integer
@@ -1659,25 +1659,28 @@ Partial Public Class Invoice
         Dim DescString As String = ""
         'Build connections here
         Cnx = New SqlClient.SqlConnection(GetSQLConnectionString)
-        Cnx.Open()
-        '---------------------
-        strSQL = "SELECT DISTINCT fldWorkCodeDesc FROM tblTimeCard INNER JOIN valTblWorkCodes ON tblTimeCard.fldTimeCardWorkCodeID = valTblWorkCodes.fldWorkCodeID " & _
-        "WHERE fldTimeCardInvoiceID = " & InvoiceID & " AND fldTimeCardEmployeeID = " & EmpID & " AND fldTimeCardDate = '" & dtTC.Date.ToShortDateString & "'"
-        Cmd = New SqlClient.SqlCommand(strSQL, Cnx)
-        Rdr = Cmd.ExecuteReader
-        If Rdr.HasRows Then
-            While Rdr.Read
-                If DescString = "" Then
-                    DescString = Rdr("fldWorkCodeDesc")
-                Else
-                    DescString += ", " & Rdr("fldWorkCodeDesc")
-                End If
-            End While
-        End If
-        Rdr.Close()
-        Cnx.Close()
-        Cmd.Dispose()
-        Cnx.Dispose()
+        Try
+            Cnx.Open()
+            '---------------------
+            strSQL = "SELECT DISTINCT fldWorkCodeDesc FROM tblTimeCard INNER JOIN valTblWorkCodes ON tblTimeCard.fldTimeCardWorkCodeID = valTblWorkCodes.fldWorkCodeID " & _
+            "WHERE fldTimeCardInvoiceID = " & InvoiceID & " AND fldTimeCardEmployeeID = " & EmpID & " AND fldTimeCardDate = '" & dtTC.Date.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "'"
+            Cmd = New SqlClient.SqlCommand(strSQL, Cnx)
+            Rdr = Cmd.ExecuteReader
+            If Rdr.HasRows Then
+                While Rdr.Read
+                    If DescString = "" Then
+                        DescString = Rdr("fldWorkCodeDesc")
+                    Else
+                        DescString += ", " & Rdr("fldWorkCodeDesc")
+                    End If
+                End While
+            End If
+            Rdr.Close()
+            Cnx.Close()
+            Cmd.Dispose()
+        Finally
+            Cnx.Dispose()
+        End Try
         Return DescString
     End Function
     Private Sub UpdateInvoiceBalanceTotals()
@@ -1791,70 +1794,73 @@ Partial Public Class Invoice
     Private Sub BuildWorkCodeDescriptions()
         FixWorkCodeInvoices()
         Dim Cnx As New SqlClient.SqlConnection(GetSQLConnectionString), Cmd As SqlClient.SqlCommand, Rdr As SqlClient.SqlDataReader
-        ' Stale rows are removed before reading, so the loop below only has to add missing ones.
-        RemoveCurrentWorkCodeAssociations()
-        ' Totals are per work code: time × rate + markup, summed over the invoice's cards.
-        ' Example: a card of 2 h × 100 with no markup and one of 1 h × 100 with 25 markup give
-        ' 325.
-        Dim strGetInfo As String = "SELECT fldTimeCardWorkCodeID, valtblWorkCodes.fldSortOrder, fldWorkCodeDesc, fldWorkCodeLongDescription, " & _
-            "Sum(([fldTimeCardBillableTime]*[fldTimeCardBillableRate])+[fldTimeCardMarkUpDollars]) AS TotalBillableDollars " & _
-            "FROM (tblTimeCard INNER JOIN valTblWorkCodes ON tblTimeCard.fldTimeCardWorkCodeID = valTblWorkCodes.fldWorkCodeID) " & _
-            "INNER JOIN tblEmployees ON tblTimeCard.fldTimeCardEmployeeID = tblEmployees.fldEmployeeID " & _
-            "WHERE tblTimeCard.fldTimeCardInvoiceID = " & InvoiceID & " " & _
-            "GROUP BY fldTimeCardWorkCodeID, valtblWorkCodes.fldSortOrder, fldWorkCodeDesc;"
-        Cmd = New SqlClient.SqlCommand(strGetInfo, Cnx)
-        Cnx.Open()
-        Rdr = Cmd.ExecuteReader
-        Dim FinalInsList As New List(Of KeyValuePair(Of String, String))
-        While Rdr.Read
-            If Not Rdr("fldTimeCardWorkCodeID") Is Nothing Then
-                Dim InsertCheckSQL As Object
-                Dim InsertSQL As String, Params() As Object
-                Dim WorkCodeID As Integer, WorkCodeDecription As String, SortOrder As Integer, WorkCodeAmount As Double
-                ' Any existing row for this invoice and work code blocks the insert. Descriptions
-                ' and amounts already stored are never updated by this routine.
-                InsertCheckSQL = "SELECT fldID, fldIWCDInvoiceID, fldIWCDWorkCodeID, fldIWCDDescription, fldSortOrder, TotalBillableDollars FROM tblInvoiceWorkCodeDescription WHERE fldIWCDInvoiceID = " & InvoiceID & " " & _
-                "AND fldIWCDWorkCodeID = " & Rdr("fldTimeCardWorkCodeID")
-                InsertSQL = "INSERT INTO tblInvoiceWorkCodeDescription (fldIWCDInvoiceID, fldIWCDWorkCodeID, fldSortOrder, fldIWCDDescription, TotalBillableDollars) VALUES ({0}, {1}, {2}, '{3}', {4})"
-
-                WorkCodeID = Rdr("fldTimeCardWorkCodeID")
-                SortOrder = CInt(nz(Rdr("fldSortOrder"), 0))
-                If DefaultLongWorkCodes Then
-                    Dim tmp As String
-                    tmp = nz(Rdr("fldWorkCodeLongDescription"), "")
-                    If tmp = "" Then 'use an existing long description for this invoice/work code pair
-                        tmp = nz(DLookup("fldIWCDDescription", "tblInvoiceWorkCodeDescription", String.Format("fldIWCDWorkCodeID = {0} AND fldIWCDInvoiceID = {1}", WorkCodeID, InvoiceID)), "")
-                    End If
-                    WorkCodeDecription = tmp
-                Else
-                    WorkCodeDecription = Rdr("fldWorkCodeDesc")
-                End If
-                WorkCodeAmount = nz(Rdr("TotalBillableDollars"), CDbl(0))
-                ' Single quotes are doubled because the description goes inside a quoted SQL
-                ' literal: Client's becomes Client''s.
-                Params = New Object() {InvoiceID, WorkCodeID, SortOrder, WorkCodeDecription.Replace("'", "''"), WorkCodeAmount}
-                Dim TmpInsKeyVal As New KeyValuePair(Of String, String)(InsertCheckSQL, String.Format(InsertSQL, Params))
-                FinalInsList.Add(TmpInsKeyVal)
-            End If
-        End While
-        ' The reader must be closed before the check and insert commands run on the same
-        ' connection. SqlClient allows only one open reader per connection unless MARS is enabled,
-        ' which is why the statements are gathered first.
-        Rdr.Close()
-        For Each CurPair As KeyValuePair(Of String, String) In FinalInsList
-            Cmd = New SqlClient.SqlCommand(CurPair.Key, Cnx)
-            'Check needs to return true or false that record exists
+        Try
+            ' Stale rows are removed before reading, so the loop below only has to add missing ones.
+            RemoveCurrentWorkCodeAssociations()
+            ' Totals are per work code: time × rate + markup, summed over the invoice's cards.
+            ' Example: a card of 2 h × 100 with no markup and one of 1 h × 100 with 25 markup give
+            ' 325.
+            Dim strGetInfo As String = "SELECT fldTimeCardWorkCodeID, valtblWorkCodes.fldSortOrder, fldWorkCodeDesc, fldWorkCodeLongDescription, " & _
+                "Sum(([fldTimeCardBillableTime]*[fldTimeCardBillableRate])+[fldTimeCardMarkUpDollars]) AS TotalBillableDollars " & _
+                "FROM (tblTimeCard INNER JOIN valTblWorkCodes ON tblTimeCard.fldTimeCardWorkCodeID = valTblWorkCodes.fldWorkCodeID) " & _
+                "INNER JOIN tblEmployees ON tblTimeCard.fldTimeCardEmployeeID = tblEmployees.fldEmployeeID " & _
+                "WHERE tblTimeCard.fldTimeCardInvoiceID = " & InvoiceID & " " & _
+                "GROUP BY fldTimeCardWorkCodeID, valtblWorkCodes.fldSortOrder, fldWorkCodeDesc, fldWorkCodeLongDescription;"
+            Cmd = New SqlClient.SqlCommand(strGetInfo, Cnx)
+            Cnx.Open()
             Rdr = Cmd.ExecuteReader
-            Dim HasRows As Boolean = Rdr.HasRows
+            Dim FinalInsList As New List(Of KeyValuePair(Of String, String))
+            While Rdr.Read
+                If Not Rdr("fldTimeCardWorkCodeID") Is Nothing Then
+                    Dim InsertCheckSQL As Object
+                    Dim InsertSQL As String, Params() As Object
+                    Dim WorkCodeID As Integer, WorkCodeDecription As String, SortOrder As Integer, WorkCodeAmount As Double
+                    ' Any existing row for this invoice and work code blocks the insert. Descriptions
+                    ' and amounts already stored are never updated by this routine.
+                    InsertCheckSQL = "SELECT fldID, fldIWCDInvoiceID, fldIWCDWorkCodeID, fldIWCDDescription, fldSortOrder, TotalBillableDollars FROM tblInvoiceWorkCodeDescription WHERE fldIWCDInvoiceID = " & InvoiceID & " " & _
+                    "AND fldIWCDWorkCodeID = " & Rdr("fldTimeCardWorkCodeID")
+                    InsertSQL = "INSERT INTO tblInvoiceWorkCodeDescription (fldIWCDInvoiceID, fldIWCDWorkCodeID, fldSortOrder, fldIWCDDescription, TotalBillableDollars) VALUES ({0}, {1}, {2}, '{3}', {4})"
+
+                    WorkCodeID = Rdr("fldTimeCardWorkCodeID")
+                    SortOrder = CInt(nz(Rdr("fldSortOrder"), 0))
+                    If DefaultLongWorkCodes Then
+                        Dim tmp As String
+                        tmp = nz(Rdr("fldWorkCodeLongDescription"), "")
+                        If tmp = "" Then 'use an existing long description for this invoice/work code pair
+                            tmp = nz(DLookup("fldIWCDDescription", "tblInvoiceWorkCodeDescription", String.Format("fldIWCDWorkCodeID = {0} AND fldIWCDInvoiceID = {1}", WorkCodeID, InvoiceID)), "")
+                        End If
+                        WorkCodeDecription = tmp
+                    Else
+                        WorkCodeDecription = Rdr("fldWorkCodeDesc")
+                    End If
+                    WorkCodeAmount = nz(Rdr("TotalBillableDollars"), CDbl(0))
+                    ' Single quotes are doubled because the description goes inside a quoted SQL
+                    ' literal: Client's becomes Client''s.
+                    Params = New Object() {InvoiceID, WorkCodeID, SortOrder, WorkCodeDecription.Replace("'", "''"), WorkCodeAmount}
+                    Dim TmpInsKeyVal As New KeyValuePair(Of String, String)(InsertCheckSQL, String.Format(InsertSQL, Params))
+                    FinalInsList.Add(TmpInsKeyVal)
+                End If
+            End While
+            ' The reader must be closed before the check and insert commands run on the same
+            ' connection. SqlClient allows only one open reader per connection unless MARS is enabled,
+            ' which is why the statements are gathered first.
             Rdr.Close()
-            If Not HasRows Then
-                Cmd = New SqlClient.SqlCommand(CurPair.Value, Cnx)
-                Cmd.ExecuteNonQuery()
-            End If
-        Next
-        Cnx.Close()
-        Cmd.Dispose()
-        Cnx.Dispose()
+            For Each CurPair As KeyValuePair(Of String, String) In FinalInsList
+                Cmd = New SqlClient.SqlCommand(CurPair.Key, Cnx)
+                'Check needs to return true or false that record exists
+                Rdr = Cmd.ExecuteReader
+                Dim HasRows As Boolean = Rdr.HasRows
+                Rdr.Close()
+                If Not HasRows Then
+                    Cmd = New SqlClient.SqlCommand(CurPair.Value, Cnx)
+                    Cmd.ExecuteNonQuery()
+                End If
+            Next
+            Cnx.Close()
+            Cmd.Dispose()
+        Finally
+            Cnx.Dispose()
+        End Try
     End Sub
     ''' <summary>
     ''' Adds a tblInvoiceProjectDescriptions row for each project on the invoice's cards that has
@@ -1929,8 +1935,9 @@ Partial Public Class Invoice
     Private Sub BuildStaffDescriptions()
         RemoveCurrentStaffAssociations()
         Dim Cnx As New SqlClient.SqlConnection(GetSQLConnectionString), Cmd As SqlClient.SqlCommand, Rdr As SqlClient.SqlDataReader
-        Dim strSQL As String = "SELECT DISTINCT fldEmployeeID, fldFirstName & ' ' & fldLastName as FullName FROM tblTimeCard INNER JOIN tblEmployees ON tblTimeCard.fldTimeCardEmployeeID = tblEmployees.fldEmployeeID WHERE fldTimeCardInvoiceID = " & InvoiceID
+        Dim strSQL As String = "SELECT DISTINCT fldEmployeeID, fldFirstName + ' ' + fldLastName as fldStaffDescription FROM tblTimeCard INNER JOIN tblEmployees ON tblTimeCard.fldTimeCardEmployeeID = tblEmployees.fldEmployeeID WHERE fldTimeCardInvoiceID = " & InvoiceID
         Cmd = New SqlClient.SqlCommand(strSQL, Cnx)
+        Cnx.Open()
         Rdr = Cmd.ExecuteReader
         Dim FinalList As New List(Of KeyValuePair(Of String, Object()))
         ' The values travel as parameters, so no quote doubling is needed on this path, unlike the
@@ -1967,8 +1974,9 @@ Partial Public Class Invoice
         RemoveCurrentDepartmentAssociations()
         Dim Cnx As New SqlClient.SqlConnection(GetSQLConnectionString), Cmd As SqlClient.SqlCommand, Rdr As SqlClient.SqlDataReader
         Dim DeptValues As New List(Of Object())
-        Dim strSQL As String = "SELECT DISTINCT fldDepartmentID, fldDepartmentDescription FROM tblTimeCard INNER JOIN (SELECT valTblWorkCodes.fldWorkCodeID, " & _
-            "CASE IsNull(qryWorkCodeDeptRelationships.fldWorkCodeID, 0) WHEN 0 THEN 0 ELSE qryWorkCodeDeptRelationships.fldWorkCodeDeptID END AS fldWorkCodeDeptID " & _
+        Cnx.Open()
+        Dim strSQL As String = "SELECT DISTINCT fldWorkCodeDeptID AS fldDepartmentID, fldDepartmentDescription FROM tblTimeCard INNER JOIN (SELECT valTblWorkCodes.fldWorkCodeID, " & _
+            "CASE IsNull(qryWorkCodeDeptRelationships.fldWorkCodeID, 0) WHEN 0 THEN 0 ELSE qryWorkCodeDeptRelationships.fldWorkCodeDeptID END AS fldWorkCodeDeptID, qryWorkCodeDeptRelationships.fldWCDeptDesc AS fldDepartmentDescription " & _
             "FROM valTblWorkCodes LEFT JOIN (SELECT tblWorkCodeDeptRelationships.fldWorkCodeID, tblWorkCodeDeptRelationships.fldWorkCodeDeptID, valTblWorkCodeDepts.fldWCDeptDesc " & _
             "FROM valTblWorkCodeDepts INNER JOIN tblWorkCodeDeptRelationships ON valTblWorkCodeDepts.fldWCDeptID = tblWorkCodeDeptRelationships.fldWorkCodeDeptID ) AS " & _
             "qryWorkCodeDeptRelationships ON valTblWorkCodes.fldWorkCodeID = qryWorkCodeDeptRelationships.fldWorkCodeID) AS qryWorkCodeDepartments ON tblTimeCard.fldTimeCardWorkCodeID = " & _
@@ -1978,12 +1986,7 @@ Partial Public Class Invoice
         Dim FinalList As New List(Of KeyValuePair(Of String, String))
         While Rdr.Read
             Dim InsCheck As String, InsExecute As String
-            InsCheck = "SELECT COUNT(DISTINCT fldDepartmentID) FROM tblTimeCard INNER JOIN (SELECT valTblWorkCodes.fldWorkCodeID, " & _
-            "CASE IsNull(qryWorkCodeDeptRelationships.fldWorkCodeID, 0) WHEN 0 THEN 0 ELSE qryWorkCodeDeptRelationships.fldWorkCodeDeptID END AS fldWorkCodeDeptID " & _
-            "FROM valTblWorkCodes LEFT JOIN (SELECT tblWorkCodeDeptRelationships.fldWorkCodeID, tblWorkCodeDeptRelationships.fldWorkCodeDeptID, valTblWorkCodeDepts.fldWCDeptDesc " & _
-            "FROM valTblWorkCodeDepts INNER JOIN tblWorkCodeDeptRelationships ON valTblWorkCodeDepts.fldWCDeptID = tblWorkCodeDeptRelationships.fldWorkCodeDeptID ) AS " & _
-            "qryWorkCodeDeptRelationships ON valTblWorkCodes.fldWorkCodeID = qryWorkCodeDeptRelationships.fldWorkCodeID) AS qryWorkCodeDepartments ON tblTimeCard.fldTimeCardWorkCodeID = " & _
-            "qryWorkCodeDepartments.fldWorkCodeID WHERE fldTimeCardInvoiceID = " & InvoiceID
+            InsCheck = "SELECT COUNT(fldInvoiceDepartmentDescriptionID) FROM tblInvoiceDepartmentDescriptions WHERE fldInvoiceID = @InvoiceID AND fldDepartmentID = @ItemID"
             InsExecute = "INSERT INTO tblInvoiceDepartmentDescriptions (fldInvoiceID, fldDepartmentID, fldDepartmentDescription) VALUES (@InvoiceID, @ItemID, @Description)"
             FinalList.Add(New KeyValuePair(Of String, String)(InsCheck, InsExecute))
             ' DeptValues and FinalList are filled in the same iteration, so index i in one belongs
@@ -1995,6 +1998,8 @@ Partial Public Class Invoice
             Dim tmpKVP As KeyValuePair(Of String, String) = FinalList(i)
             Dim CheckExists As Integer
             Cmd = New SqlClient.SqlCommand(tmpKVP.Key, Cnx)
+            Cmd.Parameters.AddWithValue("@InvoiceID", DeptValues(i)(0))
+            Cmd.Parameters.AddWithValue("@ItemID", DeptValues(i)(1))
             CheckExists = CInt(Cmd.ExecuteScalar)
             If CheckExists = 0 Then
                 Cmd = New SqlClient.SqlCommand(tmpKVP.Value, Cnx)
@@ -2016,6 +2021,7 @@ Partial Public Class Invoice
         RemoveCurrentGroupAssociations()
         Dim Cnx As New SqlClient.SqlConnection(GetSQLConnectionString), Cmd As SqlClient.SqlCommand, Rdr As SqlClient.SqlDataReader
         Dim GroupValues As New List(Of Object())
+        Cnx.Open()
         Dim strSQL As String = "SELECT DISTINCT fldGroupID, fldGroupDescription FROM tblTimeCard INNER JOIN (SELECT valTblWorkCodes.fldWorkCodeID, " & _
             "CASE IsNull([qryWorkCodeGroupRelationships].[fldWorkCodeID], 0) WHEN 0 THEN 0 ELSE [qryWorkCodeGroupRelationships].[fldWorkCodeGroupID] END AS fldGroupID, " & _
             " CASE IsNull([qryWorkCodeGroupRelationships].[fldWorkCodeID], 0) WHEN 0 THEN 'Other' ELSE [qryWorkCodeGroupRelationships].[fldWorkCodeGroupDescription] END " & _
@@ -2029,14 +2035,7 @@ Partial Public Class Invoice
         Dim FinalList As New List(Of KeyValuePair(Of String, String))
         While Rdr.Read
             Dim InsCheck As String, InsExecute As String
-            InsCheck = "SELECT DISTINCT fldGroupID, fldGroupDescription FROM tblTimeCard INNER JOIN (SELECT valTblWorkCodes.fldWorkCodeID, " & _
-            "CASE IsNull([qryWorkCodeGroupRelationships].[fldWorkCodeID], 0) WHEN 0 THEN 0 ELSE [qryWorkCodeGroupRelationships].[fldWorkCodeGroupID] END AS fldGroupID,  " & _
-            "CASE IsNull([qryWorkCodeGroupRelationships].[fldWorkCodeID], 0) WHEN 0 THEN 'Other' ELSE [qryWorkCodeGroupRelationships].[fldWorkCodeGroupDescription] END AS fldGroupDescription " & _
-            "FROM valTblWorkCodes LEFT JOIN (SELECT tblWorkCodeGroupRelationships.fldWorkCodeID,  " & _
-            "tblWorkCodeGroupRelationships.fldWorkCodeGroupID, valtblWorkCodeGroups.fldWorkCodeGroupDescription FROM tblWorkCodeGroupRelationships INNER JOIN valtblWorkCodeGroups  " & _
-            "ON tblWorkCodeGroupRelationships.fldWorkCodeGroupID = valtblWorkCodeGroups.fldWorkCodeGroupID ) AS qryWorkCodeGroupRelationships " & _
-            "ON valTblWorkCodes.fldWorkCodeID = qryWorkCodeGroupRelationships.fldWorkCodeID) AS qryWorkCodeGroups ON tblTimeCard.fldTimeCardWorkCodeID = " & _
-            "qryWorkCodeGroups.fldWorkCodeID WHERE fldTimeCardInvoiceID = " & InvoiceID
+            InsCheck = "SELECT COUNT(fldInvoiceGroupDescriptionID) FROM tblInvoiceGroupDescriptions WHERE fldInvoiceID = @InvoiceID AND fldGroupID = @ItemID"
             InsExecute = "INSERT INTO tblInvoiceGroupDescriptions (fldInvoiceID, fldGroupID, fldGroupDescription) VALUES (@InvoiceID, @ItemID, @Description)"
             FinalList.Add(New KeyValuePair(Of String, String)(InsCheck, InsExecute))
             ' GroupValues and FinalList grow together, so index i pairs them in the insert loop
@@ -2048,6 +2047,8 @@ Partial Public Class Invoice
             Dim tmpKVP As KeyValuePair(Of String, String) = FinalList(i)
             Dim CheckExists As Integer
             Cmd = New SqlClient.SqlCommand(tmpKVP.Key, Cnx)
+            Cmd.Parameters.AddWithValue("@InvoiceID", GroupValues(i)(0))
+            Cmd.Parameters.AddWithValue("@ItemID", GroupValues(i)(1))
             CheckExists = CInt(Cmd.ExecuteScalar)
             If CheckExists = 0 Then
                 Cmd = New SqlClient.SqlCommand(tmpKVP.Value, Cnx)

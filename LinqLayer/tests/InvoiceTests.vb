@@ -19,8 +19,10 @@ Public Class InvoiceTests
         End Using
         Assert.NotEqual(0, invoiceID)
         Assert.Equal(invoiceID, Db.Run("SELECT fldTimeCardInvoiceID FROM tblTimeCard WHERE fldTimeCardID = @t", "@t", card))
+        Db.Run("UPDATE tblContacts SET fldInvoiceDefaultPrintAging = 1 WHERE fldContactID = @c", "@c", contactID)
         Using im As New InvoiceManager(contactID)
             Assert.Equal(contactID, im.Single().ContactID)
+            Assert.False(im.Single().PrintAging)
             Assert.Equal(contactID, im.GetBillToContactID(contactID))
         End Using
     End Sub

@@ -123,6 +123,9 @@ Public Class InvoiceHeadingManager
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
+            If disposing Then
+                db.Dispose()
+            End If
         End If
         Me.disposedValue = True
     End Sub

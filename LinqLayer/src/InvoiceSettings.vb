@@ -266,7 +266,7 @@ Public Class InvoiceSettings
         Dim sqlText As String
         Dim sqlConn As New SqlConnection(GetSQLConnectionString)
         Dim sqlSelect As SqlCommand
-        Dim sqlReader As SqlDataReader
+        Dim sqlReader As SqlDataReader = Nothing
         sqlText = "SELECT fldInvoiceDefaultUseLetterHead, fldInvoiceUseLetterheadGraphic, fldPrintInvoiceNumber, " & _
                   "fldInvoiceDefaultIncludeExpense, fldInvoicePrintExpense, fldInvoiceDefaultIncludeExpenseNotes, fldInvoiceInlineExpenses, fldInvoiceDefaultPrintAging, " & _
                   "fldInvoiceDefaultPrintHours,  fldInvoiceDefaultPrintRates, fldInvoicePrintAmounts, fldInvoicePrintWorkCodes, " & _
@@ -276,50 +276,53 @@ Public Class InvoiceSettings
                   "FROM tblContacts WHERE fldContactID = @ContactID"
 
         sqlSelect = New SqlCommand(sqlText, sqlConn)
-        sqlSelect.Parameters.AddWithValue("@ContactID", ContactID)
-        sqlConn.Open()
-        sqlReader = sqlSelect.ExecuteReader
-        ' Each row read overwrites every property, so if more than one row matched, the last one
-        ' wins. With no row, the firm's defaults are loaded on a separate connection while this
-        ' reader is still open.
-        If sqlReader.HasRows Then
-            While sqlReader.Read
-                Me.PrintOnLetterhead = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseLetterHead"), False))
-                Me.UseLetterheadGraphic = CBool(nz(sqlReader.Item("fldInvoiceUseLetterheadGraphic"), False))
-                Me.PrintInvoiceNumber = CBool(nz(sqlReader.Item("fldPrintInvoiceNumber"), False))
-                Me.IncludeExpenses = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpense"), False))
-                Me.PrintExpenses = CBool(nz(sqlReader.Item("fldInvoicePrintExpense"), False))
-                Me.IncludeExpenseNotes = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpenseNotes"), False))
-                Me.InlineExpenses = CBool(nz(sqlReader.Item("fldInvoiceInlineExpenses"), False))
-                Me.PrintAging = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintAging"), False))
-                Me.PrintHours = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintHours"), False))
-                Me.PrintRates = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintRates"), False))
-                Me.PrintAmounts = CBool(nz(sqlReader.Item("fldInvoicePrintAmounts"), False))
-                Me.PrintWorkCodes = CBool(nz(sqlReader.Item("fldInvoicePrintWorkCodes"), False))
-                Me.PrintTimeCardNotes = CBool(nz(sqlReader.Item("fldInvoicePrintTimeCardNotes"), False))
-                Me.UseColumns = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintColumns"), False))
-                Me.UseLongWorkCodeDescriptions = CBool(nz(sqlReader.Item("fldInvoiceDefaultLongWorkCodes"), False))
-                Me.PrintSubtotals = CBool(nz(sqlReader.Item("fldInvoiceDefaultShowSubtotal"), False))
-                Me.PrintPreviousBalanceCurrentPayments = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintPrevBalancePayment"), False))
-                Me.ToBePrinted = CBool(nz(sqlReader.Item("fldInvoiceDefaultToBePrinted"), False))
-                Me.ToBeEmailed = CBool(nz(sqlReader.Item("fldInvoiceDefaultToBeEmailed"), False))
-                ' When the False fallback is used, CInt turns it into 0, which is PNG, not the PDF
-                ' of the field initializer or of GetSettingsForInvoice.
-                Me.ToBeEmailedAs = CType(CInt(nz(sqlReader.Item("fldInvoiceDefaultEmailFormat"), False)), InvoiceFileType)
-                Me.IncludeHeading = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseHeader"), False))
-                Me.IncludeClosing = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseClosing"), False))
-                ' The contact table supplies no value for this. Only a stored invoice can turn it
-                ' on.
-                Me.HideTimeCardWith0Hours = False
-            End While
-        Else
-            ' Get My Company Defaults
-            GetMyCompanyDefaultSettings()
-        End If
-        sqlReader.Close()
-        sqlSelect.Dispose()
-        sqlConn.Close()
-        sqlConn.Dispose()
+        Try
+            sqlSelect.Parameters.AddWithValue("@ContactID", ContactID)
+            sqlConn.Open()
+            sqlReader = sqlSelect.ExecuteReader
+            ' Each row read overwrites every property, so if more than one row matched, the last one
+            ' wins. With no row, the firm's defaults are loaded on a separate connection while this
+            ' reader is still open.
+            If sqlReader.HasRows Then
+                While sqlReader.Read
+                    Me.PrintOnLetterhead = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseLetterHead"), False))
+                    Me.UseLetterheadGraphic = CBool(nz(sqlReader.Item("fldInvoiceUseLetterheadGraphic"), False))
+                    Me.PrintInvoiceNumber = CBool(nz(sqlReader.Item("fldPrintInvoiceNumber"), False))
+                    Me.IncludeExpenses = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpense"), False))
+                    Me.PrintExpenses = CBool(nz(sqlReader.Item("fldInvoicePrintExpense"), False))
+                    Me.IncludeExpenseNotes = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpenseNotes"), False))
+                    Me.InlineExpenses = CBool(nz(sqlReader.Item("fldInvoiceInlineExpenses"), False))
+                    Me.PrintAging = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintAging"), False))
+                    Me.PrintHours = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintHours"), False))
+                    Me.PrintRates = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintRates"), False))
+                    Me.PrintAmounts = CBool(nz(sqlReader.Item("fldInvoicePrintAmounts"), False))
+                    Me.PrintWorkCodes = CBool(nz(sqlReader.Item("fldInvoicePrintWorkCodes"), False))
+                    Me.PrintTimeCardNotes = CBool(nz(sqlReader.Item("fldInvoicePrintTimeCardNotes"), False))
+                    Me.UseColumns = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintColumns"), False))
+                    Me.UseLongWorkCodeDescriptions = CBool(nz(sqlReader.Item("fldInvoiceDefaultLongWorkCodes"), False))
+                    Me.PrintSubtotals = CBool(nz(sqlReader.Item("fldInvoiceDefaultShowSubtotal"), False))
+                    Me.PrintPreviousBalanceCurrentPayments = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintPrevBalancePayment"), False))
+                    Me.ToBePrinted = CBool(nz(sqlReader.Item("fldInvoiceDefaultToBePrinted"), False))
+                    Me.ToBeEmailed = CBool(nz(sqlReader.Item("fldInvoiceDefaultToBeEmailed"), False))
+                    ' When the False fallback is used, CInt turns it into 0, which is PNG, not the PDF
+                    ' of the field initializer or of GetSettingsForInvoice.
+                    Me.ToBeEmailedAs = CType(CInt(nz(sqlReader.Item("fldInvoiceDefaultEmailFormat"), False)), InvoiceFileType)
+                    Me.IncludeHeading = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseHeader"), False))
+                    Me.IncludeClosing = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseClosing"), False))
+                    ' The contact table supplies no value for this. Only a stored invoice can turn it
+                    ' on.
+                    Me.HideTimeCardWith0Hours = False
+                End While
+            Else
+                ' Get My Company Defaults
+                GetMyCompanyDefaultSettings()
+            End If
+        Finally
+            If sqlReader IsNot Nothing Then sqlReader.Close()
+            sqlSelect.Dispose()
+            sqlConn.Close()
+            sqlConn.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -330,7 +333,7 @@ Public Class InvoiceSettings
         Dim sqlText As String
         Dim sqlConn As New SqlConnection(GetSQLConnectionString)
         Dim sqlSelect As SqlCommand
-        Dim sqlReader As SqlDataReader
+        Dim sqlReader As SqlDataReader = Nothing
         ' The INNER JOIN means a company with no tblMyCompanyInfo2 row returns nothing and gets
         ' the hard defaults, even if tblMyCompanyInfo has its row. IncludeExpenseNotes is the only
         ' column taken from mc2.
@@ -343,74 +346,77 @@ Public Class InvoiceSettings
                   "FROM tblMyCompanyInfo mc1 INNER JOIN tblMyCompanyInfo2 mc2 ON mc1.fldCompanyID = mc2.fldCompanyID " & _
                   "WHERE mc1.fldCompanyID = @CompanyID"
         sqlSelect = New SqlCommand(sqlText, sqlConn)
-        ' The company is resolved from the signed-in employee, so two employees of different
-        ' companies can load different defaults.
-        sqlSelect.Parameters.AddWithValue("@CompanyID", GetEmployeeCompanyID(GetEmployeeID))
-        sqlConn.Open()
-        sqlReader = sqlSelect.ExecuteReader
-        ' Rows are handled as in GetDefaultSettingsForContact: the last row read wins.
-        If sqlReader.HasRows Then
-            While sqlReader.Read
-                Me.PrintOnLetterhead = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseLetterHead"), False))
-                Me.UseLetterheadGraphic = CBool(nz(sqlReader.Item("fldInvoiceUseLetterheadGraphic"), False))
-                Me.PrintInvoiceNumber = CBool(nz(sqlReader.Item("fldPrintInvoiceNumber"), False))
-                Me.IncludeExpenses = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpense"), False))
-                ' This query selects no separate print-expenses column, so PrintExpenses always
-                ' equals IncludeExpenses for firm defaults.
-                Me.PrintExpenses = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpense"), False))
-                Me.IncludeExpenseNotes = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpenseNotes"), False))
-                Me.InlineExpenses = CBool(nz(sqlReader.Item("fldInvoiceInlineExpenses"), False))
-                Me.PrintAging = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintAging"), False))
-                Me.PrintHours = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintHours"), False))
-                Me.PrintRates = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintRates"), False))
-                Me.PrintAmounts = CBool(nz(sqlReader.Item("fldInvoicePrintAmounts"), False))
-                Me.PrintWorkCodes = CBool(nz(sqlReader.Item("fldInvoicePrintWorkCodes"), False))
-                Me.PrintTimeCardNotes = CBool(nz(sqlReader.Item("fldInvoicePrintTimeCardNotes"), False))
-                Me.UseColumns = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintColumns"), False))
-                Me.UseLongWorkCodeDescriptions = CBool(nz(sqlReader.Item("fldInvoiceDefaultLongWorkCodes"), False))
-                Me.PrintSubtotals = CBool(nz(sqlReader.Item("fldInvoiceDefaultShowSubtotal"), False))
-                Me.PrintPreviousBalanceCurrentPayments = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintPrevBalancePayment"), False))
-                Me.ToBeEmailed = CBool(nz(sqlReader.Item("fldInvoiceDefaultToBeEmailed"), False))
-                ' As with contact defaults, a False fallback becomes 0, which is PNG.
-                Me.ToBeEmailedAs = CType(CInt(nz(sqlReader.Item("fldInvoiceDefaultEmailFormat"), False)), InvoiceFileType)
-                ' The firm record has no to-be-printed column here, so firm defaults always mark
-                ' the invoice for printing.
-                Me.ToBePrinted = True
-                Me.IncludeHeading = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseHeader"), False))
-                Me.IncludeClosing = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseClosing"), False))
+        Try
+            ' The company is resolved from the signed-in employee, so two employees of different
+            ' companies can load different defaults.
+            sqlSelect.Parameters.AddWithValue("@CompanyID", GetEmployeeCompanyID(GetEmployeeID))
+            sqlConn.Open()
+            sqlReader = sqlSelect.ExecuteReader
+            ' Rows are handled as in GetDefaultSettingsForContact: the last row read wins.
+            If sqlReader.HasRows Then
+                While sqlReader.Read
+                    Me.PrintOnLetterhead = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseLetterHead"), False))
+                    Me.UseLetterheadGraphic = CBool(nz(sqlReader.Item("fldInvoiceUseLetterheadGraphic"), False))
+                    Me.PrintInvoiceNumber = CBool(nz(sqlReader.Item("fldPrintInvoiceNumber"), False))
+                    Me.IncludeExpenses = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpense"), False))
+                    ' This query selects no separate print-expenses column, so PrintExpenses always
+                    ' equals IncludeExpenses for firm defaults.
+                    Me.PrintExpenses = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpense"), False))
+                    Me.IncludeExpenseNotes = CBool(nz(sqlReader.Item("fldInvoiceDefaultIncludeExpenseNotes"), False))
+                    Me.InlineExpenses = CBool(nz(sqlReader.Item("fldInvoiceInlineExpenses"), False))
+                    Me.PrintAging = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintAging"), False))
+                    Me.PrintHours = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintHours"), False))
+                    Me.PrintRates = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintRates"), False))
+                    Me.PrintAmounts = CBool(nz(sqlReader.Item("fldInvoicePrintAmounts"), False))
+                    Me.PrintWorkCodes = CBool(nz(sqlReader.Item("fldInvoicePrintWorkCodes"), False))
+                    Me.PrintTimeCardNotes = CBool(nz(sqlReader.Item("fldInvoicePrintTimeCardNotes"), False))
+                    Me.UseColumns = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintColumns"), False))
+                    Me.UseLongWorkCodeDescriptions = CBool(nz(sqlReader.Item("fldInvoiceDefaultLongWorkCodes"), False))
+                    Me.PrintSubtotals = CBool(nz(sqlReader.Item("fldInvoiceDefaultShowSubtotal"), False))
+                    Me.PrintPreviousBalanceCurrentPayments = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintPrevBalancePayment"), False))
+                    Me.ToBeEmailed = CBool(nz(sqlReader.Item("fldInvoiceDefaultToBeEmailed"), False))
+                    ' As with contact defaults, a False fallback becomes 0, which is PNG.
+                    Me.ToBeEmailedAs = CType(CInt(nz(sqlReader.Item("fldInvoiceDefaultEmailFormat"), False)), InvoiceFileType)
+                    ' The firm record has no to-be-printed column here, so firm defaults always mark
+                    ' the invoice for printing.
+                    Me.ToBePrinted = True
+                    Me.IncludeHeading = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseHeader"), False))
+                    Me.IncludeClosing = CBool(nz(sqlReader.Item("fldInvoiceDefaultUseClosing"), False))
+                    Me.HideTimeCardWith0Hours = False
+                End While
+            Else
+                ' Use hard defaults
+                Me.PrintOnLetterhead = True
+                Me.UseLetterheadGraphic = True
+                Me.PrintInvoiceNumber = True
+                Me.IncludeExpenses = True
+                Me.PrintExpenses = True
+                Me.IncludeExpenseNotes = True
+                Me.InlineExpenses = True
+                Me.PrintAging = True
+                Me.PrintHours = True
+                Me.PrintRates = True
+                Me.PrintAmounts = True
+                Me.PrintWorkCodes = True
+                Me.PrintTimeCardNotes = True
+                Me.UseColumns = True
+                Me.UseLongWorkCodeDescriptions = True
+                Me.PrintSubtotals = True
+                ' ToBePrinted and PrintPreviousBalanceCurrentPayments are not assigned in this branch.
+                ' They keep whatever the instance held before the call: False on a new instance, or
+                ' values from an earlier load.
+                Me.ToBeEmailed = False
+                Me.ToBeEmailedAs = InvoiceFileType.PDF
+                Me.IncludeHeading = True
+                Me.IncludeClosing = True
                 Me.HideTimeCardWith0Hours = False
-            End While
-        Else
-            ' Use hard defaults
-            Me.PrintOnLetterhead = True
-            Me.UseLetterheadGraphic = True
-            Me.PrintInvoiceNumber = True
-            Me.IncludeExpenses = True
-            Me.PrintExpenses = True
-            Me.IncludeExpenseNotes = True
-            Me.InlineExpenses = True
-            Me.PrintAging = True
-            Me.PrintHours = True
-            Me.PrintRates = True
-            Me.PrintAmounts = True
-            Me.PrintWorkCodes = True
-            Me.PrintTimeCardNotes = True
-            Me.UseColumns = True
-            Me.UseLongWorkCodeDescriptions = True
-            Me.PrintSubtotals = True
-            ' ToBePrinted and PrintPreviousBalanceCurrentPayments are not assigned in this branch.
-            ' They keep whatever the instance held before the call: False on a new instance, or
-            ' values from an earlier load.
-            Me.ToBeEmailed = False
-            Me.ToBeEmailedAs = InvoiceFileType.PDF
-            Me.IncludeHeading = True
-            Me.IncludeClosing = True
-            Me.HideTimeCardWith0Hours = False
-        End If
-        sqlReader.Close()
-        sqlSelect.Dispose()
-        sqlConn.Close()
-        sqlConn.Dispose()
+            End If
+        Finally
+            If sqlReader IsNot Nothing Then sqlReader.Close()
+            sqlSelect.Dispose()
+            sqlConn.Close()
+            sqlConn.Dispose()
+        End Try
 
     End Sub
 
@@ -423,7 +429,7 @@ Public Class InvoiceSettings
         Dim sqlText As String
         Dim sqlConn As New SqlConnection(GetSQLConnectionString)
         Dim sqlSelect As SqlCommand
-        Dim sqlReader As SqlDataReader
+        Dim sqlReader As SqlDataReader = Nothing
         sqlText = "SELECT fldInvoicePrintOnLetterhead, fldInvoiceUseLetterheadGraphic," & _
                   "fldInvoicePrintInvoiceNumber, fldInvoiceIncludeExpense, " & _
                   "fldInvoicePrintExpense, fldInvoiceIncludeExpenseNotes, fldInvoiceInlineExpenses, fldInvoicePrintAging, " & _
@@ -434,52 +440,55 @@ Public Class InvoiceSettings
                   "FROM tblInvoice WHERE fldInvoiceID = @InvoiceID"
 
         sqlSelect = New SqlCommand(sqlText, sqlConn)
-        sqlSelect.Parameters.AddWithValue("@InvoiceID", InvoiceID)
+        Try
+            sqlSelect.Parameters.AddWithValue("@InvoiceID", InvoiceID)
 
-        sqlConn.Open()
-        sqlReader = sqlSelect.ExecuteReader
-        ' If more than one row matched, the last row read wins. The firm defaults load on their
-        ' own connection while this reader is still open.
-        If sqlReader.HasRows Then
-            While sqlReader.Read
+            sqlConn.Open()
+            sqlReader = sqlSelect.ExecuteReader
+            ' If more than one row matched, the last row read wins. The firm defaults load on their
+            ' own connection while this reader is still open.
+            If sqlReader.HasRows Then
+                While sqlReader.Read
 
-                Me.PrintOnLetterhead = CBool(nz(sqlReader.Item("fldInvoicePrintOnLetterhead"), False))
-                Me.UseLetterheadGraphic = CBool(nz(sqlReader.Item("fldInvoiceUseLetterheadGraphic"), False))
-                Me.PrintInvoiceNumber = CBool(nz(sqlReader.Item("fldInvoicePrintInvoiceNumber"), False))
-                Me.IncludeExpenses = CBool(nz(sqlReader.Item("fldInvoiceIncludeExpense"), False))
-                Me.PrintExpenses = CBool(nz(sqlReader.Item("fldInvoicePrintExpense"), False))
-                Me.IncludeExpenseNotes = CBool(nz(sqlReader.Item("fldInvoiceIncludeExpenseNotes"), False))
-                Me.InlineExpenses = CBool(nz(sqlReader.Item("fldInvoiceInlineExpenses"), False))
-                Me.PrintAging = CBool(nz(sqlReader.Item("fldInvoicePrintAging"), False))
-                Me.PrintHours = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintHours"), False))
-                Me.PrintRates = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintRates"), False))
-                Me.PrintAmounts = CBool(nz(sqlReader.Item("fldInvoicePrintAmounts"), False))
-                Me.PrintWorkCodes = CBool(nz(sqlReader.Item("fldInvoicePrintWorkCodes"), False))
-                Me.PrintTimeCardNotes = CBool(nz(sqlReader.Item("fldInvoicePrintTimeCardNotes"), False))
-                Me.UseColumns = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintColumns"), False))
-                Me.UseLongWorkCodeDescriptions = CBool(nz(sqlReader.Item("fldInvoiceDefaultLongWorkCodes"), False))
-                Me.PrintSubtotals = CBool(nz(sqlReader.Item("fldInvoiceShowSubtotal"), False))
-                Me.PrintPreviousBalanceCurrentPayments = CBool(nz(sqlReader.Item("fldInvoicePrintPrevBalancePayment"), False))
-                Me.ToBePrinted = CBool(nz(sqlReader.Item("fldInvoiceToBePrinted"), False))
-                Me.ToBeEmailed = CBool(nz(sqlReader.Item("fldInvoiceDefaultToBeEmailed"), False))
-                ' Unlike the default loaders, the fallback here is PDF (1), so a missing format
-                ' stays PDF.
-                Me.ToBeEmailedAs = CType(CInt(nz(sqlReader.Item("fldInvoiceDefaultEmailFormat"), InvoiceFileType.PDF)), InvoiceFileType)
-                ' This is the only loader that reads this flag from the database. The other two
-                ' always set it to False.
-                Me.HideTimeCardWith0Hours = CBool(nz(sqlReader.Item("fldInvoiceHideZeroTimeCards"), False))
-                Me.IncludeHeading = CBool(nz(sqlReader.Item("fldInvoiceIncludeBillingHeading"), False))
-                Me.IncludeClosing = CBool(nz(sqlReader.Item("fldInvoiceIncludeBillingClosing"), False))
-            End While
-        Else
-            ' If the invoice record is not found,
-            ' apply my company's default settings.
-            GetMyCompanyDefaultSettings()
-        End If
-        sqlReader.Close()
-        sqlSelect.Dispose()
-        sqlConn.Close()
-        sqlConn.Dispose()
+                    Me.PrintOnLetterhead = CBool(nz(sqlReader.Item("fldInvoicePrintOnLetterhead"), False))
+                    Me.UseLetterheadGraphic = CBool(nz(sqlReader.Item("fldInvoiceUseLetterheadGraphic"), False))
+                    Me.PrintInvoiceNumber = CBool(nz(sqlReader.Item("fldInvoicePrintInvoiceNumber"), False))
+                    Me.IncludeExpenses = CBool(nz(sqlReader.Item("fldInvoiceIncludeExpense"), False))
+                    Me.PrintExpenses = CBool(nz(sqlReader.Item("fldInvoicePrintExpense"), False))
+                    Me.IncludeExpenseNotes = CBool(nz(sqlReader.Item("fldInvoiceIncludeExpenseNotes"), False))
+                    Me.InlineExpenses = CBool(nz(sqlReader.Item("fldInvoiceInlineExpenses"), False))
+                    Me.PrintAging = CBool(nz(sqlReader.Item("fldInvoicePrintAging"), False))
+                    Me.PrintHours = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintHours"), False))
+                    Me.PrintRates = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintRates"), False))
+                    Me.PrintAmounts = CBool(nz(sqlReader.Item("fldInvoicePrintAmounts"), False))
+                    Me.PrintWorkCodes = CBool(nz(sqlReader.Item("fldInvoicePrintWorkCodes"), False))
+                    Me.PrintTimeCardNotes = CBool(nz(sqlReader.Item("fldInvoicePrintTimeCardNotes"), False))
+                    Me.UseColumns = CBool(nz(sqlReader.Item("fldInvoiceDefaultPrintColumns"), False))
+                    Me.UseLongWorkCodeDescriptions = CBool(nz(sqlReader.Item("fldInvoiceDefaultLongWorkCodes"), False))
+                    Me.PrintSubtotals = CBool(nz(sqlReader.Item("fldInvoiceShowSubtotal"), False))
+                    Me.PrintPreviousBalanceCurrentPayments = CBool(nz(sqlReader.Item("fldInvoicePrintPrevBalancePayment"), False))
+                    Me.ToBePrinted = CBool(nz(sqlReader.Item("fldInvoiceToBePrinted"), False))
+                    Me.ToBeEmailed = CBool(nz(sqlReader.Item("fldInvoiceDefaultToBeEmailed"), False))
+                    ' Unlike the default loaders, the fallback here is PDF (1), so a missing format
+                    ' stays PDF.
+                    Me.ToBeEmailedAs = CType(CInt(nz(sqlReader.Item("fldInvoiceDefaultEmailFormat"), InvoiceFileType.PDF)), InvoiceFileType)
+                    ' This is the only loader that reads this flag from the database. The other two
+                    ' always set it to False.
+                    Me.HideTimeCardWith0Hours = CBool(nz(sqlReader.Item("fldInvoiceHideZeroTimeCards"), False))
+                    Me.IncludeHeading = CBool(nz(sqlReader.Item("fldInvoiceIncludeBillingHeading"), False))
+                    Me.IncludeClosing = CBool(nz(sqlReader.Item("fldInvoiceIncludeBillingClosing"), False))
+                End While
+            Else
+                ' If the invoice record is not found,
+                ' apply my company's default settings.
+                GetMyCompanyDefaultSettings()
+            End If
+        Finally
+            If sqlReader IsNot Nothing Then sqlReader.Close()
+            sqlSelect.Dispose()
+            sqlConn.Close()
+            sqlConn.Dispose()
+        End Try
     End Sub
 
 End Class

@@ -59,6 +59,7 @@ Public Class NewDocumentManager
                             ' leaves it in the new folder without a database row.
                             db.SubmitChanges()
                         Catch ex As Exception
+                            db.tblDocuments.DeleteOnSubmit(Doc.DocumentTable)
                             MsgBox(ex.Message)
                         End Try
 
@@ -82,6 +83,7 @@ Public Class NewDocumentManager
                     Try
                         db.SubmitChanges()
                     Catch ex As Exception
+                        db.tblDocuments.DeleteOnSubmit(d.DocumentTable)
                         MsgBox(ex.Message)
                     End Try
 

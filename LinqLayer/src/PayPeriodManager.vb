@@ -47,7 +47,7 @@ Public Class PayPeriod
     End Property
     Property Description() As String
         Get
-            Return nz(_valTblPayPeriodTable.fldPayPeriodDesc, 0)
+            Return nz(_valTblPayPeriodTable.fldPayPeriodDesc, "")
         End Get
         Set(ByVal value As String)
             _valTblPayPeriodTable.fldPayPeriodDesc = value

@@ -1989,14 +1989,6 @@ Partial Public Class tblProject
     Public Property fldProjectReminderUnit As Integer?
     <Column(Storage:="_fldProjectReminderValue", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldProjectReminderValue As Integer?
-    <Column(Storage:="_fldProjecStatustNotUnprocessedTaskListOn", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjecStatustNotUnprocessedTaskListOn As String
-    <Column(Storage:="_fldProjecStatustUnprocessedTaskListOn", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjecStatustUnprocessedTaskListOn As String
-    <Column(Storage:="_fldProjecStatustUnprocessedTaskListUnit", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjecStatustUnprocessedTaskListUnit As String
-    <Column(Storage:="_fldProjecStatustUnprocessedTaskListValue", DbType:="NVarChar(255)", UpdateCheck:=UpdateCheck.Never)> _
-    Public Property fldProjecStatustUnprocessedTaskListValue As String
     <Column(Storage:="_fldProjectEstimatePopupOn", DbType:="Bit", UpdateCheck:=UpdateCheck.Never)> _
     Public Property fldProjectEstimatePopupOn As Boolean?
     <Column(Storage:="_fldProjectEstimatePopupUnit", DbType:="Int", UpdateCheck:=UpdateCheck.Never)> _

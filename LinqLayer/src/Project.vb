@@ -1013,6 +1013,9 @@ Public Class Project
                         cn.Close()
                     Catch ex As Exception
 
+                    Finally
+                        cmd.Dispose()
+                        cn.Dispose()
                     End Try
                     Return strDesc
                 End If
@@ -1096,7 +1099,7 @@ Public Class Project
     ''' Fraction of the promise window already used: days from CreatedDate to today over days from
     ''' CreatedDate to PromisedDate, rounded to 2 places. Created on the 1st, promised for the 11th,
     ''' today the 6th: 5 / 10 = 0.5. Past the promised date it exceeds 1. Returns 0 when no date is
-    ''' promised.
+    ''' promised, or promised for the day it was created.
     ''' </summary>
     Public ReadOnly Property DeliveryPercentage() As Double
         Get
@@ -1110,7 +1113,7 @@ Public Class Project
                 ' days remaining.
                 Dim intDaysToGo As Long = DateDiff(DateInterval.Day, CreatedDate, Date.Now.Date)
 
-                Dim dblPercentage As Double = intDaysToGo / intTotalDays
+                Dim dblPercentage As Double = If(intTotalDays = 0, 0, intDaysToGo / intTotalDays)
                 Return Math.Round(dblPercentage, 2)
             End If
         End Get
@@ -1388,10 +1391,10 @@ Public Class Project
         proj.fldProjectReminderOn = ReminderOn
         proj.fldProjectReminderUnit = ReminderUnit
         proj.fldProjectReminderValue = ReminderValue
-        proj.fldProjecStatustNotUnprocessedTaskListOn = NotUnprocessedOn
-        proj.fldProjecStatustUnprocessedTaskListOn = UnprocessedOn
-        proj.fldProjecStatustUnprocessedTaskListUnit = UnprocessedUnit
-        proj.fldProjecStatustUnprocessedTaskListValue = UnprocessedValue
+        proj.fldProjectStatusNotUnprocessedPopupOn = NotUnprocessedOn
+        proj.fldProjectStatusUnprocessedPopupOn = UnprocessedOn
+        proj.fldProjectStatusUnprocessedPopupUnit = UnprocessedUnit
+        proj.fldProjectStatusUnprocessedPopupValue = UnprocessedValue
         proj.fldProjectEstimatePopupOn = EstimatePopupOn
         proj.fldProjectEstimatePopupUnit = EstimatePopupUnit
         proj.fldProjectEstimatePopupValue = EstimatePopupValue

@@ -69,12 +69,13 @@ Public Class ProjectTests
             p.DescriptionID = descID
             pm.Save(p)
             Assert.Equal("Payroll", p.Description)
+            p.UnprocessedOn = True
             p.CreateProject()
         End Using
         Using pm As New ProjectManager(contactID, False)
             Assert.Equal(2, pm.Count)
         End Using
-        Assert.Equal(1, Db.Run("SELECT COUNT(*) FROM tblProject WHERE fldProjectContactID = @c AND fldProjectType = 1", "@c", contactID))
+        Assert.Equal(1, Db.Run("SELECT COUNT(*) FROM tblProject WHERE fldProjectContactID = @c AND fldProjectType = 1 AND fldProjectStatusUnprocessedPopupOn = 1", "@c", contactID))
     End Sub
 
     <Fact>

@@ -65,6 +65,11 @@ Public Class RelationshipTypeManager
 
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
+            If disposing Then
+                If db IsNot Nothing Then
+                    db.Dispose()
+                End If
+            End If
         End If
         Me.disposedValue = True
     End Sub

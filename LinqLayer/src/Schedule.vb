@@ -937,7 +937,7 @@ Public Class Schedule
                 Try
                     ' Keeps the begin date and swaps in the new time of day. ScheduleBegin's
                     ' setter then rewrites ScheduleBeginTime with the same time again.
-                    Me.ScheduleBegin = CDate(Me.ScheduleBegin.Date.ToString & " " & t.ToShortTimeString)
+                    Me.ScheduleBegin = Me.ScheduleBegin.Date.Add(t.TimeOfDay)
 
                 Catch ex As Exception
                 End Try

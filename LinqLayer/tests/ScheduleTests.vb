@@ -90,6 +90,16 @@ Public Class ScheduleTests
     End Sub
 
     <Fact>
+    Public Sub ANewTimeMovesTheAppointmentsBeginWithinItsDay()
+        Using sm As New ScheduleManager(1, NewContactID())
+            Dim s As Schedule = sm.AddNew()
+            s.ScheduleBegin = New Date(2026, 5, 4, 9, 0, 0)
+            s.TimeString = "2:30 PM"
+            Assert.Equal(New Date(2026, 5, 4, 14, 30, 0), s.ScheduleBegin)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CallsAndToDosAreSavedOnTheActivityListAndDeleted()
         Dim contactID As Integer = NewContactID()
         Using cm As New CallsManager(contactID)

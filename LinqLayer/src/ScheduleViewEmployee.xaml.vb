@@ -57,7 +57,9 @@ Partial Public Class ScheduleViewEmployee
 #Region " Appointments "
     Private Sub OnEmployeeIDChanged(ByVal EmpID As Integer) Handles Me.MyEmployeeIDChanged
 
+        Dim OldAppointments As ScheduleManager = Appointments
         Appointments = New ScheduleManager(EmpID)
+        If OldAppointments IsNot Nothing Then OldAppointments.Dispose()
 
         ' Failed removals are ignored so the remaining blocks still get cleared.
         For Each Appt In AppointmentItems

@@ -120,7 +120,7 @@ Partial Public Class ScheduleViewItem
 				' offset within Me shrinks back once the new Start repositions it.
 				Me.Start = Me.Start.AddMinutes(Diff)
 			Else
-				Me.Duration += Diff
+				Me.Duration = Math.Max(0, CInt(Me.Duration + Diff))
 				' Resizing leaves the top in place, so DragStart must be reset or the same
 				' travel would be added again on the next move.
 				DragStart = System.Windows.Input.Mouse.GetPosition(Me).Y
@@ -135,7 +135,7 @@ Partial Public Class ScheduleViewItem
 	''' </summary>
 	Private Sub SetLocation()
 		Try
-			Dim Pnl As Canvas = Me.Parent
+			Dim Pnl As Canvas = TryCast(Me.Parent, Canvas)
 			Canvas.SetTop(Me, Me.Start.Hour * 60 + Me.Start.Minute)
 			Canvas.SetLeft(Me, 90)
 			Me.Height = Me.Duration
@@ -147,7 +147,7 @@ Partial Public Class ScheduleViewItem
 		If IsDragging Then
 			Dim Diff
 			Diff = System.Windows.Input.Mouse.GetPosition(Me).Y - DragStart
-			Me.Duration += Diff
+			Me.Duration = Math.Max(0, CInt(Me.Duration + Diff))
 			' Reset for the same reason as the resize branch of RectDrag_MouseMove.
 			DragStart = System.Windows.Input.Mouse.GetPosition(Me).Y
 			SetLocation()

@@ -308,6 +308,8 @@ Public Class TimeCardSummaryView
             Me.EmployeeList = New EmployeeManager()
             Me.ContactList = New ContactNameManager(True, companyItem.MyCompany1.TimeCardClientsOnly)
             Me.WorkCodeList = New WorkCodeManager
+            Me.ProjectList = New ProjectManager()
+            Me.AssignmentList = New ProjectAssignmentManager()
         End Using
         ' cboEmployee binds to the EmployeeList resource, so the list must be assigned above
         ' before this value can match an item.

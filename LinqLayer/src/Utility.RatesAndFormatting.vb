@@ -397,13 +397,15 @@ Partial Module Utility
                     mIT2 = Format(DateAdd(DateInterval.Month, 1, dtInvoiceDate), "MMMM") _
                         & ", " & Format(DateAdd(DateInterval.Month, 1, dtInvoiceDate), "yyyy")
                 Case "CurrentWeek"
-                    ' DayOfWeek counts Sunday as 0. A Wednesday invoice date therefore moves 3 + 7
+                    ' DayOfWeek counts Sunday as 0. A Wednesday invoice date therefore moves 6 - 3 + 7
                     ' = 10 days ahead, to the Saturday of the following week.
-                    mIT2 = Format(dtInvoiceDate.AddDays(dtInvoiceDate.DayOfWeek + 7), "dddd, MMMM d")
+                    mIT2 = Format(dtInvoiceDate.AddDays(6 - dtInvoiceDate.DayOfWeek + 7), "dddd, MMMM d")
                 Case "PreviousWeek"
                     ' A Wednesday invoice date moves 3 days ahead, to the Saturday of the same
                     ' week.
-                    mIT2 = Format(dtInvoiceDate.AddDays(dtInvoiceDate.DayOfWeek), "dddd, MMMM d")
+                    mIT2 = Format(dtInvoiceDate.AddDays(6 - dtInvoiceDate.DayOfWeek), "dddd, MMMM d")
+                Case Else
+                    mIT2 = mIT1.Replace("<<", "")
             End Select
             ' Cutting out the whole marker lets the next search find the following one. Each pass
             ' rescans from the start of the text.

@@ -56,6 +56,8 @@ Partial Module Utility
             End Select
         Next i
 
+        ret = Trim(ret)
+
         ' Trailing periods are removed before leading ones. For example, "..a.b.." becomes "a.b".
         ' A string of only periods ends as "", and the loop stops because Right("", 1) is "".
         If Right(ret, 1) = "." Then
@@ -70,7 +72,7 @@ Partial Module Utility
             Loop While Left(ret, 1) = "."
         End If
 
-        ' Trim runs after the periods are stripped, so "name. " ends as "name.".
+        ' Trim runs before and after the periods are stripped, so "name. " ends as "name".
         Return Trim(ret)
     End Function
 
@@ -270,6 +272,7 @@ Partial Module Utility
 
         dbStr = String.Format("Initial Catalog={0};", rk.GetValue("Database", "OfficeToolsPro"))
         userStr = String.Format("User ID={0};Password={1};", rk.GetValue("SQLUser", "sa"), rk.GetValue("SQLPass", "YOUR_SQL_PASSWORD"))
+        rk.Close()
         Return String.Format("{0}{1}{2}", serverStr, dbStr, userStr)
     End Function
 

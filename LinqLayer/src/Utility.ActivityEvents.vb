@@ -13,9 +13,9 @@ Partial Module Utility
         If id Then
             update = True
             t = am.GetActivity(id)
-            ' The update flag stays True here, so the new-item defaults below are not applied to
+            ' The update flag is cleared here, so the new-item defaults below are applied to
             ' this freshly created activity.
-            If t Is Nothing Then t = am.Create
+            If t Is Nothing Then t = am.Create : update = False
         Else
             t = am.Create
         End If
@@ -80,7 +80,7 @@ Partial Module Utility
         If id Then
             update = True
             t = am.GetActivity(id)
-            If t Is Nothing Then t = am.Create
+            If t Is Nothing Then t = am.Create : update = False
         Else
             t = am.Create
         End If

@@ -251,7 +251,7 @@ Partial Module Utility
     ''' </summary>
     Public Const qryInvoiceProjectDetailSub = "SELECT tblTimeCard.fldTimeCardInvoiceID, qryTimeCardProjects.fldProjectID AS fldTimeCardProjectID," & _
         " valTblWorkCodes.fldWorkCodeID, tblTimeCard.fldTimeCardEmployeeID, tblEmployees.fldSortOrder," & _
-        " [fldFirstName] & ' ' & [fldLastName] AS FullName," & _
+        " [fldFirstName] + ' ' + [fldLastName] AS FullName," & _
         " Sum(tblTimeCard.fldTimeCardBillableTime) AS SumOffldTimeCardBillableTime," & _
         " Sum(([fldTimeCardBillableTime]*[fldTimeCardBillableRate])+[fldTimeCardMarkUpDollars]) AS BillableDollars," & _
         " Sum([fldTimeCardBillableTime]+[fldTimeCardMarkUpHrs]) AS BillableHours," & _
@@ -262,7 +262,7 @@ Partial Module Utility
     " ON tblTimeCard.fldTimeCardID = qryTimeCardProjects.fldTimeCardID" & _
     " GROUP BY tblTimeCard.fldTimeCardInvoiceID, qryTimeCardProjects.fldProjectID," & _
         " valTblWorkCodes.fldWorkCodeID, tblTimeCard.fldTimeCardEmployeeID, tblEmployees.fldSortOrder," & _
-        " [fldFirstName] & ' ' & [fldLastName]" & _
+        " [fldFirstName] + ' ' + [fldLastName]" & _
     " HAVING ((Not (tblTimeCard.fldTimeCardInvoiceID) Is Null And (tblTimeCard.fldTimeCardInvoiceID)<>0)) "
 
     ''' <summary>
@@ -276,13 +276,13 @@ Partial Module Utility
     " HAVING ((Not (tblTimeCard.fldTimeCardInvoiceID) Is Null And (tblTimeCard.fldTimeCardInvoiceID)<>0))" & _
     " ORDER BY tblTimeCard.fldTimeCardInvoiceID"
 
-    Public Const qryInvoiceDepartmentSummarySub = "SELECT tblTimeCard.fldTimeCardInvoiceID AS fldInvoiceID, qryWorkCodeDepartments.fldDepartmentID," & _
+    Public Const qryInvoiceDepartmentSummarySub = "SELECT tblTimeCard.fldTimeCardInvoiceID AS fldInvoiceID, qryWorkCodeDepartments.fldWorkCodeDeptID AS fldDepartmentID," & _
         " Sum(([fldTimeCardBillableTime]*[fldTimeCardBillableRate])+[fldTimeCardMarkUpDollars]) AS fldBillableDollars," & _
         " Sum([fldTimeCardBillableTime]+[fldTimeCardMarkUpHrs]) AS fldBillableTime" & _
     " FROM tblTimeCard INNER JOIN" & _
     " (" & qryWorkCodeDepartments & ") AS qryWorkCodeDepartments" & _
     " ON tblTimeCard.fldTimeCardWorkCodeID = qryWorkCodeDepartments.fldWorkCodeID" & _
-    " GROUP BY tblTimeCard.fldTimeCardInvoiceID, qryWorkCodeDepartments.fldDepartmentID, qryWorkCodeDepartments.fldDepartmentDescription" & _
+    " GROUP BY tblTimeCard.fldTimeCardInvoiceID, qryWorkCodeDepartments.fldWorkCodeDeptID" & _
     " HAVING ((Not (tblTimeCard.fldTimeCardInvoiceID) Is Null And (tblTimeCard.fldTimeCardInvoiceID)<>0)) "
     ''' <summary>
     ''' The same hours and dollars formula as the staff and project summaries, but grouped by work

@@ -51,6 +51,7 @@ Partial Public Class WPFActivityList
         End Get
         Set(ByVal value As Boolean)
             _showSchedule = value
+            Me.chkSchedule.IsChecked = value
             RaiseEvent FilterChanged()
         End Set
     End Property
@@ -61,6 +62,7 @@ Partial Public Class WPFActivityList
         End Get
         Set(ByVal value As Boolean)
             _showProjects = value
+            Me.chkProjects.IsChecked = value
             RaiseEvent FilterChanged()
         End Set
     End Property
@@ -72,6 +74,7 @@ Partial Public Class WPFActivityList
         End Get
         Set(ByVal value As Boolean)
             _showAssignments = value
+            Me.chkAssignments.IsChecked = value
             RaiseEvent FilterChanged()
         End Set
     End Property
@@ -83,6 +86,7 @@ Partial Public Class WPFActivityList
         End Get
         Set(ByVal value As Boolean)
             _showDocuments = value
+            Me.chkDocuments.IsChecked = value
             RaiseEvent FilterChanged()
         End Set
     End Property
@@ -94,6 +98,7 @@ Partial Public Class WPFActivityList
         End Get
         Set(ByVal value As Boolean)
             _showCalls = value
+            Me.chkCalls.IsChecked = value
             RaiseEvent FilterChanged()
         End Set
     End Property
@@ -105,6 +110,7 @@ Partial Public Class WPFActivityList
         End Get
         Set(ByVal value As Boolean)
             _showToDos = value
+            Me.chkToDos.IsChecked = value
             RaiseEvent FilterChanged()
         End Set
     End Property
@@ -115,6 +121,7 @@ Partial Public Class WPFActivityList
         End Get
         Set(ByVal value As Boolean)
             _showEmail = value
+            Me.chkEmail.IsChecked = value
             RaiseEvent FilterChanged()
         End Set
     End Property
@@ -125,6 +132,7 @@ Partial Public Class WPFActivityList
         End Get
         Set(ByVal value As Boolean)
             _showAlerts = value
+            Me.chkAlerts.IsChecked = value
             RaiseEvent FilterChanged()
         End Set
     End Property
@@ -337,7 +345,7 @@ Partial Public Class WPFActivityList
                 For n = 0 To AM.Count - 1
                     Dim Activity As Activity
                     Activity = AM.Item(index)
-                    If Activity.ActivityListDate.Date >= Date.Now Then
+                    If Activity.ActivityListDate.Date >= Date.Now.Date Then
                         AM.Remove(Activity)
                         index -= 1
                     End If
@@ -652,14 +660,19 @@ Partial Public Class WPFActivityList
     End Sub
 
     Private Sub txtTo_TextChanged(sender As Object, e As System.Windows.Controls.TextChangedEventArgs)
-        Try
-            Dim result As New Date
+        Dim result As New Date
 
-            ' Each edit is parsed at once. Text that parses is rewritten in short date form, and
-            ' text that fails shows a message and clears the box.
-            result = CDate(txtTo.Text)
+        ' Each edit is applied once it parses or the box is empty. When the box loses focus,
+        ' text that parses is rewritten in short date form, and text that fails shows a message
+        ' and clears the box.
+        If txtTo.Text = "" OrElse Date.TryParse(txtTo.Text, result) Then Filter()
+    End Sub
+
+    Private Sub txtTo_LostFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txtTo.LostFocus
+        Try
+            If txtTo.Text = "" Then Exit Sub
+            Dim result As Date = CDate(txtTo.Text)
             txtTo.Text = result.ToShortDateString
-            Filter()
         Catch ex As Exception
             MsgBox("To Date must be in 'mm/dd/yy' format")
             txtTo.Text = ""
@@ -667,12 +680,16 @@ Partial Public Class WPFActivityList
     End Sub
 
     Private Sub txtFrom_TextChanged(sender As Object, e As System.Windows.Controls.TextChangedEventArgs)
-        Try
-            Dim result As New Date
+        Dim result As New Date
 
-            result = CDate(txtFrom.Text)
+        If txtFrom.Text = "" OrElse Date.TryParse(txtFrom.Text, result) Then Filter()
+    End Sub
+
+    Private Sub txtFrom_LostFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txtFrom.LostFocus
+        Try
+            If txtFrom.Text = "" Then Exit Sub
+            Dim result As Date = CDate(txtFrom.Text)
             txtFrom.Text = result.ToShortDateString
-            Filter()
         Catch ex As Exception
             MsgBox("From Date must be in 'mm/dd/yy' format")
             txtFrom.Text = ""

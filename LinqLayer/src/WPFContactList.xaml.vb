@@ -302,6 +302,7 @@ Partial Public Class WPFContactList
             item.lLine3.Visibility = Visibility.Visible
             item.lLine4.Visibility = Visibility.Visible
             item.lLine5.Visibility = Visibility.Visible
+            item.Height = Double.NaN
             If item.lLine5.Text = "" Then
                 item.Height = 73
             End If
@@ -365,6 +366,7 @@ Partial Public Class WPFContactList
             item.lLine3.Visibility = Visibility.Visible
             item.lLine4.Visibility = Visibility.Visible
             item.lLine5.Visibility = Visibility.Visible
+            item.Height = Double.NaN
             If item.lLine5.Text = "" Then
                 item.Height = 73
             End If
@@ -452,7 +454,7 @@ Partial Public Class WPFContactList
         Dim item As New WPFListItem(itemID, itemName, tempFullName, tempMainPhone, tempAcctMgr, tempBillMgr, itemAcct)
         item.Width = ItemWidth
         item.ContactType = itemCotType
-        item.OriginalIndex = Items.Count - 1
+        item.OriginalIndex = Items.Count
         Dim tempCurrentValue As Integer = _CurrentValue
         ' With no remembered id (0), the first contact loaded is selected. SelectItem then sets
         ' _CurrentValue to its id, so later items no longer match 0. Otherwise only the item with
@@ -604,6 +606,7 @@ Partial Public Class WPFContactList
         Item.lLine4.Visibility = Visibility.Visible
         Item.lLine5.Visibility = Visibility.Visible
         ' Same height rule as in OnItemMouseHover: the lowest-numbered empty line sets the height.
+        Item.Height = Double.NaN
         If Item.lLine5.Text = "" Then
             Item.Height = 73
         End If
@@ -778,6 +781,7 @@ Partial Public Class WPFContactList
                     item.lLine3.Visibility = Visibility.Visible
                     item.lLine4.Visibility = Visibility.Visible
                     item.lLine5.Visibility = Visibility.Visible
+                    item.Height = Double.NaN
                     If item.lLine5.Text = "" Then
                         item.Height = 73
                     End If

@@ -55,8 +55,8 @@ Public Class WorkCodeManager
             db.valTblWorkCodes.InsertOnSubmit(wc.WorkCodeTable)
         End If
 
-        wc.HasChanged = False
         db.SubmitChanges()
+        wc.HasChanged = False
     End Sub
     ''' <summary>
     ''' The new code is only added to the list. Nothing reaches the database until Save.

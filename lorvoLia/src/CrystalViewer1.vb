@@ -44,12 +44,14 @@ Public Class CrystalViewer1
                 Dim m_image As Image = New Bitmap(m_size.Width, m_size.Height)
                 Dim m_g As Graphics = Graphics.FromImage(m_image)
                 m_g.FillRectangle(Brushes.White, 0, 0, m_size.Width, m_size.Height)
+                m_g.Dispose()
                 ft.SignatureGraphic = m_image
             ElseIf ft.SignatureGraphic.Size = New Size(1, 1) Then
                 Dim m_size As New Size(284, 85)
                 Dim m_image As Image = New Bitmap(m_size.Width, m_size.Height)
                 Dim m_g As Graphics = Graphics.FromImage(m_image)
                 m_g.FillRectangle(Brushes.White, 0, 0, m_size.Width, m_size.Height)
+                m_g.Dispose()
                 ft.SignatureGraphic = m_image
             End If
         Next

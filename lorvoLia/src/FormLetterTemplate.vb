@@ -153,10 +153,11 @@ Public Class FormLetterTemplate
       ' Each mention of LetterheadGraphic decodes another copy from the stream.
       If LetterheadGraphic Is Nothing Then
         'if no letterhead, create a letterhead image from current settings
-        Dim img As Image = CreateLetterheadFromText()
-        Dim ms As MemoryStream = New MemoryStream
-        img.Save(ms, Imaging.ImageFormat.Png)
-        Return ms.ToArray
+        Using img As Image = CreateLetterheadFromText()
+          Dim ms As MemoryStream = New MemoryStream
+          img.Save(ms, Imaging.ImageFormat.Png)
+          Return ms.ToArray
+        End Using
       Else
         Dim ms As MemoryStream = New MemoryStream
         LetterheadGraphic.Save(ms, Imaging.ImageFormat.Png)
@@ -1208,6 +1209,9 @@ Public Class FormLetterTemplate
     g.DrawString(Line2, subFont, Brushes.Black, subLine1Point.X, subLine1Point.Y)
 
     g.DrawString(Line3, subFont, Brushes.Black, subLine2Point.X, subLine2Point.Y)
+    g.Dispose()
+    titleFont.Dispose()
+    subFont.Dispose()
 
     Return canvas
 
@@ -1243,6 +1247,9 @@ Public Class FormLetterTemplate
     g.DrawString(Line1, titleFont, Brushes.Black, titlePoint.X, titlePoint.Y)
     g.DrawString(Line2, subFont, Brushes.Black, subLine1Point.X, subLine1Point.Y)
     g.DrawString(Line3, subFont, Brushes.Black, subLine2Point.X, subLine2Point.Y)
+    g.Dispose()
+    titleFont.Dispose()
+    subFont.Dispose()
 
     Return canvas
 

@@ -112,10 +112,11 @@ Public Class FormLetterTemplate2
     Public ReadOnly Property LetterheadAsBytes() As Byte()
         Get
             If LetterheadGraphic Is Nothing Then
-                Dim newheader As Image = CreateLetterheadFromText()
-                Dim letterBuffer As New MemoryStream()
-                newheader.Save(letterBuffer, System.Drawing.Imaging.ImageFormat.Png)
-                Return letterBuffer.ToArray()
+                Using newheader As Image = CreateLetterheadFromText()
+                    Dim letterBuffer As New MemoryStream()
+                    newheader.Save(letterBuffer, System.Drawing.Imaging.ImageFormat.Png)
+                    Return letterBuffer.ToArray()
+                End Using
             Else
                 Dim letterBuffer As New MemoryStream()
                 LetterheadGraphic.Save(letterBuffer, System.Drawing.Imaging.ImageFormat.Png)
@@ -913,6 +914,7 @@ Public Class FormLetterTemplate2
         End If
         DBase = String.Format("Initial Catalog={0};", settings.GetValue("Database", "OfficeToolsPro"))
         Dim SecurityString As String = String.Format("User ID={0};Password={1};", settings.GetValue("SQLUser", "sa"), settings.GetValue("SQLPass", "<SQL_PASSWORD>"))
+        settings.Close()
 
         Return String.Format("{0}{1}{2}", DBaseServer, DBase, SecurityString)
     End Function
@@ -955,6 +957,9 @@ Public Class FormLetterTemplate2
         g2.DrawString(Line1, font1, Brushes.Black, strLoc1.X, strLoc1.Y)
         g2.DrawString(line2, font2, Brushes.Black, strLoc2.X, strLoc2.Y)
         g2.DrawString(line3, font2, Brushes.Black, strLoc3.X, strLoc3.Y)
+        g2.Dispose()
+        font1.Dispose()
+        font2.Dispose()
         Return bmp2
 
     End Function
@@ -992,6 +997,9 @@ Public Class FormLetterTemplate2
         g2.DrawString(Line1, font1, Brushes.Black, strLoc1.X, strLoc1.Y)
         g2.DrawString(Line2, font2, Brushes.Black, strLoc2.X, strLoc2.Y)
         g2.DrawString(Line3, font2, Brushes.Black, strLoc3.X, strLoc3.Y)
+        g2.Dispose()
+        font1.Dispose()
+        font2.Dispose()
         Return bmp2
 
     End Function

@@ -613,6 +613,7 @@ namespace SettingsManager
                 return;
             }
             int employeeId = int.Parse((string)registry.GetValue("EmployeeID", "0"));
+            registry.Close();
             // The order must match @p0 to @p8 in the UPDATE. The employee ID is last, for the
             // WHERE clause.
             object[] objArray = new object[9]{this.sqlBool(this.ShowForToDos), this.sqlBool(this.ShowForCalls), this.sqlBool(this.ShowForAppointments), this.sqlBool(this.ShowForReviews), this.sqlBool(this.ShowForDeadlines), this.sqlBool(this.ShowForStatuses), this.sqlBool(this.ShowForEstimates), this.sqlBool(this.GoToEvent), employeeId};

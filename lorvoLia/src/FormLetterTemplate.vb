@@ -1161,6 +1161,7 @@ Public Class FormLetterTemplate
     End If
     instance = String.Format("Initial Catalog={0};", key.GetValue("Database", "OfficeToolsPro"))
     Dim password As String = String.Format("User ID={0};Password={1};", key.GetValue("SQLUser", "sa"), key.GetValue("SQLPass", "<SQL_PASSWORD>"))
+    key.Close()
     ' The result runs Data Source, Initial Catalog, then a SQL Server login's User ID and
     ' Password, each ending in ";".
     Return String.Format("{0}{1}{2}", SQLServer, instance, password)

@@ -44,6 +44,7 @@ Module Utility
 
         strConnect = String.Format("User ID={0};Password={1};", RC.GetValue("SQLUser", "sa"),
                                    RC.GetValue("SQLPass", "<sql-password>"))
+        RC.Close()
 
         ' This gives SQL Server authentication in the form "Data Source=...;Initial
         ' Catalog=...;User ID=...;Password=...;".
@@ -275,6 +276,8 @@ Module Utility
             SQLDBConn.Close()
         Catch ex As Exception
 
+        Finally
+            SQLDBConn.Dispose()
         End Try
 
         If Results Is Nothing Then

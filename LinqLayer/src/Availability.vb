@@ -210,9 +210,8 @@ Public Class AvailabilityManager
     End Sub
 
     Sub New(EmployeeID As Integer)
-        ' Filters on entity type 1, which is Staff in enEntityType, as the (Integer, Date)
-        ' overload does.
-        For Each avail In From x In db.tblAvailabilities Where x.fldEntityTypeID = 1 And x.fldEntityID = EmployeeID Select x
+        ' Staff rows only, as in the (Integer, Date) overload.
+        For Each avail In From x In db.tblAvailabilities Where x.fldEntityTypeID = enEntityType.Staff And x.fldEntityID = EmployeeID Select x
             Me.Add(New Availability(avail))
         Next
     End Sub
@@ -227,7 +226,7 @@ Public Class AvailabilityManager
         ' The date test runs in memory after all rows for the entity are fetched. Only the
         ' calendar day counts, so a 09:30 begin matches dtDate of that day at any time. Rows with
         ' no fldBegin never match.
-        For Each avail In From x In db.tblAvailabilities Where x.fldEntityTypeID = 1 And x.fldEntityID = EmployeeID
+        For Each avail In From x In db.tblAvailabilities Where x.fldEntityTypeID = enEntityType.Staff And x.fldEntityID = EmployeeID
             If avail.fldBegin.HasValue Then
                 If CDate(avail.fldBegin).Date = dtDate.Date Then
                     Me.Add(New Availability(avail))

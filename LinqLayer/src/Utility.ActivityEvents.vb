@@ -7,7 +7,7 @@ Partial Module Utility
         Dim t As Activity
         Dim update = False
 
-        Dim id As Integer = GetEventID(s.ScheduleID, 3, s.EmployeeID)
+        Dim id As Integer = GetEventID(s.ScheduleID, SCHD_EVENT, s.EmployeeID)
         ' GetEventID returns 0 when no row matches, so any nonzero id counts as an existing
         ' activity.
         If id Then
@@ -21,7 +21,7 @@ Partial Module Utility
         End If
 
         t.EmployeeID = s.EmployeeID
-        t.EventTypeID = 3
+        t.EventTypeID = SCHD_EVENT
         t.EventDate = s.ScheduleDate
         t.EventTime = s.ScheduleTime
         t.CompanyName = GetCompanyName(s.ContactID)

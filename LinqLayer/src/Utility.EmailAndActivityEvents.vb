@@ -468,7 +468,7 @@ Partial Module Utility
         Dim ActivityManager As New ActivityManager
         ' An event ID of 0 means no activity-list entry is linked to this call, so there is
         ' nothing to complete.
-        Dim EventID As Integer = GetEventID(c.CallID, 1, c.CallFor)    '1 = Calls
+        Dim EventID As Integer = GetEventID(c.CallID, CALL_EVENT, c.CallFor)
         If EventID = 0 Then Exit Sub
         Dim a As Activity = ActivityManager.GetActivity(EventID)
         If a Is Nothing Then Exit Sub
@@ -481,7 +481,7 @@ Partial Module Utility
         Dim ActivityManager As New ActivityManager
         ' Event type 2 selects the activity linked to this to-do for its employee. An ID of 0
         ' means none exists.
-        Dim EventID As Integer = GetEventID(t.ToDoID, 2, t.EmployeeID) '2 = To Do
+        Dim EventID As Integer = GetEventID(t.ToDoID, TODO_EVENT, t.EmployeeID)
         If EventID = 0 Then Exit Sub
         Dim a As Activity = ActivityManager.GetActivity(EventID)
         If a Is Nothing Then Exit Sub
@@ -511,7 +511,7 @@ Partial Module Utility
         Dim ActivityManager As New ActivityManager
         ' Event type 3 selects the activity linked to this schedule entry for its employee. An ID
         ' of 0 means none exists.
-        Dim EventID As Integer = GetEventID(s.ScheduleID, 3, s.EmployeeID)    '3 = Schedule
+        Dim EventID As Integer = GetEventID(s.ScheduleID, SCHD_EVENT, s.EmployeeID)
         If EventID = 0 Then Exit Sub
         Dim a As Activity = ActivityManager.GetActivity(EventID)
         If a Is Nothing Then Exit Sub
@@ -523,7 +523,7 @@ Partial Module Utility
     Public Sub CreateActivityListEvent(ByVal c As Calls)
         Dim EventExists As Boolean = False
         Dim ActivityManager As New ActivityManager(c.CallFor, True, Date.Now.Date) '1 = Calls
-        Dim EventID As Integer = GetEventID(c.CallID, 1, c.CallFor)
+        Dim EventID As Integer = GetEventID(c.CallID, CALL_EVENT, c.CallFor)
         Dim a As Activity
         ' A linked ID whose activity can no longer be loaded falls back to a new activity.
         ' EventExists stays True in that case, so the read and done flags below are not
@@ -536,7 +536,7 @@ Partial Module Utility
             a = ActivityManager.Create
         End If
 
-        a.EventTypeID = 1   'Calls
+        a.EventTypeID = CALL_EVENT
         a.EventDate = c.CallDate.Date
         a.EventTime = c.CallTime
         a.CompanyName = GetCompanyName(c.ContactID)
@@ -585,7 +585,7 @@ Partial Module Utility
     Public Sub CreateActivityListEvent(ByVal t As ToDo)
         Dim EventExists As Boolean = False
         Dim ActivityManager As New ActivityManager(t.EmployeeID, True, Date.Now.Date) '2 = To Do
-        Dim EventID As Integer = GetEventID(t.ToDoID, 2, t.EmployeeID)
+        Dim EventID As Integer = GetEventID(t.ToDoID, TODO_EVENT, t.EmployeeID)
         Dim a As Activity
         If EventID <> 0 Then
             EventExists = True
@@ -596,7 +596,7 @@ Partial Module Utility
         End If
 
         a.EmployeeID = t.EmployeeID
-        a.EventTypeID = 2   'To Do
+        a.EventTypeID = TODO_EVENT
         a.EventDate = t.ToDoDate.Date
         a.EventTime = t.ToDoTime
         a.CompanyName = GetCompanyName(t.ContactID)

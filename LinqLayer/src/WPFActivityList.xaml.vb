@@ -363,49 +363,49 @@ Partial Public Class WPFActivityList
             Dim Activity As Activity
             Activity = AM.Item(i)
             If Me.chkProjects.IsChecked = False Then
-                If Activity.EventTypeID = 8 Or Activity.EventTypeID = 4 Or Activity.EventTypeID = 11 Or Activity.EventTypeID = 15 Or Activity.EventTypeID = 14 Then
+                If Activity.EventTypeID = PROJECT_EVENT Or Activity.EventTypeID = DEAD_EVENT Or Activity.EventTypeID = CASE_EVENT Or Activity.EventTypeID = UNPROCESSED_EVENT Or Activity.EventTypeID = EXTENSION_EVENT Then
                     AM.Remove(Activity)
                     i -= 1
                 End If
             End If
             If Me.chkAlerts.IsChecked = False Then
-                If Activity.EventTypeID = 16 Then
+                If Activity.EventTypeID = ALERT_EVENT Then
                     AM.Remove(Activity)
                     i -= 1
                 End If
             End If
             If Me.chkAssignments.IsChecked = False Then
-                If Activity.EventTypeID = 5 Or Activity.EventTypeID = 12 Then
+                If Activity.EventTypeID = STAT_EVENT Or Activity.EventTypeID = CASE_STAT_EVENT Then
                     AM.Remove(Activity)
                     i -= 1
                 End If
             End If
             If Me.chkCalls.IsChecked = False Then
-                If Activity.EventTypeID = 1 Then
+                If Activity.EventTypeID = CALL_EVENT Then
                     AM.Remove(Activity)
                     i -= 1
                 End If
             End If
             If Me.chkDocuments.IsChecked = False Then
-                If Activity.EventTypeID = 13 Or Activity.EventTypeID = 17 Then
+                If Activity.EventTypeID = DOCUMENT_EVENT Or Activity.EventTypeID = REVIEW_EVENT Then
                     AM.Remove(Activity)
                     i -= 1
                 End If
             End If
             If Me.chkEmail.IsChecked = False Then
-                If Activity.EventTypeID = 10 Then
+                If Activity.EventTypeID = EMAIL_EVENT Then
                     AM.Remove(Activity)
                     i -= 1
                 End If
             End If
             If Me.chkSchedule.IsChecked = False Then
-                If Activity.EventTypeID = 3 Then
+                If Activity.EventTypeID = SCHD_EVENT Then
                     AM.Remove(Activity)
                     i -= 1
                 End If
             End If
             If Me.chkToDos.IsChecked = False Then
-                If Activity.EventTypeID = 2 Then
+                If Activity.EventTypeID = TODO_EVENT Then
                     AM.Remove(Activity)
                     i -= 1
                 End If

@@ -19,7 +19,7 @@ namespace DataAccessLayer
                 string instance = (string)key.GetValue("Instance", "");
                 string server = (string)key.GetValue("SQLServer", "LocalHost");
                 return "Data Source=" + (instance == "" ? server : server + "\\" + instance) + ";Initial Catalog=" + key.GetValue("Database", "OfficeToolsPro")
-                    + ";User ID=" + key.GetValue("SQLUser", "sa") + ";Password=" + key.GetValue("SQLPass", "") + ";";
+                    + ";User ID=" + key.GetValue("SQLUser", "") + ";Password=" + key.GetValue("SQLPass", "") + ";";
             }
         }
 

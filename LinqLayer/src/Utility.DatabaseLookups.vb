@@ -271,7 +271,7 @@ Partial Module Utility
         End If
 
         dbStr = String.Format("Initial Catalog={0};", rk.GetValue("Database", "OfficeToolsPro"))
-        userStr = String.Format("User ID={0};Password={1};", rk.GetValue("SQLUser", "sa"), rk.GetValue("SQLPass", "YOUR_SQL_PASSWORD"))
+        userStr = String.Format("User ID={0};Password={1};", rk.GetValue("SQLUser", ""), rk.GetValue("SQLPass", ""))
         rk.Close()
         Return String.Format("{0}{1}{2}", serverStr, dbStr, userStr)
     End Function

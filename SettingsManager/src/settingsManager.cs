@@ -449,14 +449,9 @@ namespace SettingsManager
             string server = (string)registry.GetValue("SQLServer", "");
             string catalog = (string)registry.GetValue("Database", "");
             string instance = (string)registry.GetValue("Instance", "DormetroSystems");
-            string userid = (string)registry.GetValue("SQLUser", "sa");
-            string pass = (string)registry.GetValue("SQLPass", "<sql-password>");
-            // The empty-string check covers a value that exists but is blank, which the GetValue
-            // default does not cover.
-            if (userid == "")
-                userid = "sa";
-            if (pass == "")
-                pass = "<sql-password>";
+            // The login comes from the registry alone; without one the connection fails below.
+            string userid = (string)registry.GetValue("SQLUser", "");
+            string pass = (string)registry.GetValue("SQLPass", "");
             // Builds a named-instance source of the form server\instance. With no SQLServer value
             // this becomes "\DormetroSystems".
             connection.ConnectionString = "Data Source=" + server + "\\" + instance + ";Initial Catalog=" + catalog + ";User ID=" + userid + ";Password=" + pass + ";";
@@ -582,25 +577,15 @@ namespace SettingsManager
             
             string instance = (string)registry.GetValue("Instance", "DormetroSystems");
             
-            string userid =  (string)registry.GetValue("SQLUser", "sa");
+            string userid =  (string)registry.GetValue("SQLUser", "");
             
-            string pass =  (string)registry.GetValue("SQLPass", "<sql-password>");
+            string pass =  (string)registry.GetValue("SQLPass", "");
             
             // The null check covers a value stored as a non-string type, which the string cast
             // would turn into null.
             if (instance == "" || instance == null)
             {
                 instance = "DormetroSystems";
-            }
-            
-            if (userid == "" || userid == null)
-            {
-                userid = "sa";
-            }
-            
-            if (pass == "" || pass == null)
-            {
-                pass = "<sql-password>";
             }
             
             connection.ConnectionString = "Data Source=" + server + "\\" + instance + ";Initial Catalog=" + catalog + ";User ID=" + userid + ";Password=" + pass + ";";

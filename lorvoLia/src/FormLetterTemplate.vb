@@ -1160,7 +1160,7 @@ Public Class FormLetterTemplate
       SQLServer = String.Format("Data Source={0}\{1};", key.GetValue("SQLServer", "LocalHost"), key.GetValue("Instance", "DormetroSystems"))
     End If
     instance = String.Format("Initial Catalog={0};", key.GetValue("Database", "OfficeToolsPro"))
-    Dim password As String = String.Format("User ID={0};Password={1};", key.GetValue("SQLUser", "sa"), key.GetValue("SQLPass", "<SQL_PASSWORD>"))
+    Dim password As String = String.Format("User ID={0};Password={1};", key.GetValue("SQLUser", ""), key.GetValue("SQLPass", ""))
     key.Close()
     ' The result runs Data Source, Initial Catalog, then a SQL Server login's User ID and
     ' Password, each ending in ";".

@@ -913,7 +913,7 @@ Public Class FormLetterTemplate2
             DBaseServer = String.Format("Data Source={0}\{1};", settings.GetValue("SQLServer", "LocalHost"), settings.GetValue("Instance", "DormetroSystems"))
         End If
         DBase = String.Format("Initial Catalog={0};", settings.GetValue("Database", "OfficeToolsPro"))
-        Dim SecurityString As String = String.Format("User ID={0};Password={1};", settings.GetValue("SQLUser", "sa"), settings.GetValue("SQLPass", "<SQL_PASSWORD>"))
+        Dim SecurityString As String = String.Format("User ID={0};Password={1};", settings.GetValue("SQLUser", ""), settings.GetValue("SQLPass", ""))
         settings.Close()
 
         Return String.Format("{0}{1}{2}", DBaseServer, DBase, SecurityString)

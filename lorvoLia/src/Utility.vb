@@ -42,8 +42,8 @@ Module Utility
 
         SQLDatabase = String.Format("Initial Catalog={0};", RC.GetValue("Database", "OfficeToolsPro"))
 
-        strConnect = String.Format("User ID={0};Password={1};", RC.GetValue("SQLUser", "sa"),
-                                   RC.GetValue("SQLPass", "<sql-password>"))
+        strConnect = String.Format("User ID={0};Password={1};", RC.GetValue("SQLUser", ""),
+                                   RC.GetValue("SQLPass", ""))
         RC.Close()
 
         ' This gives SQL Server authentication in the form "Data Source=...;Initial

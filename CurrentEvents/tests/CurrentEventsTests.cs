@@ -33,6 +33,8 @@ namespace CurrentEvents.Tests
             }
             List<Reminders> current = (List<Reminders>)new CurrentEvents().GetCurrentEvents(1);
             Assert.Equal(new[] { tag + "due" }, current.Select(r => r.Description).Where(d => d.StartsWith(tag)).ToArray());
+            current = (List<Reminders>)new CurrentEvents().GetCurrentEvents(2);
+            Assert.Equal(new[] { tag + "other staff" }, current.Select(r => r.Description).Where(d => d.StartsWith(tag)).ToArray());
         }
     }
 }

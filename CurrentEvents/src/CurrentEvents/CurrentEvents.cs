@@ -24,7 +24,7 @@ namespace CurrentEvents
 		{
 
 			evList = new List<Reminders>();
-			evList = Reminder.GetCurrentEvents();
+			evList = Reminder.GetCurrentEvents(EmployeeID);
 
 			return evList;
 		}

@@ -7,8 +7,8 @@ using CurrentEvents.My;
 namespace CurrentEvents
 {
 	/// <summary>
-	/// One current reminder: an event of tblCurrentEvents that belongs to the employee named in
-	/// the registry, is neither done nor dismissed, and whose reminder date has come.
+	/// One current reminder: an event of tblCurrentEvents that belongs to the given employee, is
+	/// neither done nor dismissed, and whose reminder date has come.
 	/// </summary>
 	public class Reminders
 	{
@@ -22,7 +22,7 @@ namespace CurrentEvents
 		public DateTime ReminderDate;
 		public int Priority;
 
-		public List<Reminders> GetCurrentEvents()
+		public List<Reminders> GetCurrentEvents(int EmployeeID)
 		{
 			List<Reminders> list = new List<Reminders>();
 			RegistryKey key = new MyComputer().Registry.CurrentUser.OpenSubKey("Software\\Dormetro\\SecAttr");
@@ -30,7 +30,7 @@ namespace CurrentEvents
 			{
 				conn.Open();
 				SqlCommand cmd = new SqlCommand("SELECT fldEventID, fldEventTypeID, fldContactID, fldCompanyName, fldDesc, fldEventNotes, fldDate, fldReminderDate, fldPriority FROM tblCurrentEvents WHERE fldEmployeeID = @EmployeeID AND ISNULL(fldDone, 0) = 0 AND ISNULL(fldDismissed, 0) = 0 AND fldReminderDate <= @Now ORDER BY fldReminderDate", conn);
-				cmd.Parameters.AddWithValue("@EmployeeID", int.Parse((string)key.GetValue("EmployeeID", "0")));
+				cmd.Parameters.AddWithValue("@EmployeeID", EmployeeID);
 				cmd.Parameters.AddWithValue("@Now", DateTime.Now);
 				using (SqlDataReader reader = cmd.ExecuteReader())
 				{
@@ -61,7 +61,7 @@ namespace CurrentEvents
 			string instance = (string)key.GetValue("Instance", "");
 			string server = (string)key.GetValue("SQLServer", "LocalHost");
 			return "Data Source=" + (instance == "" ? server : server + "\\" + instance) + ";Initial Catalog=" + key.GetValue("Database", "OfficeToolsPro")
-				+ ";User ID=" + key.GetValue("SQLUser", "sa") + ";Password=" + key.GetValue("SQLPass", "") + ";";
+				+ ";User ID=" + key.GetValue("SQLUser", "") + ";Password=" + key.GetValue("SQLPass", "") + ";";
 		}
 	}
 }

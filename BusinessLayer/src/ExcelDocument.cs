@@ -200,11 +200,11 @@ namespace BusinessLayer
 
                 return fileLocationPath + FileName;
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                // On failure the exception message is returned in place of a path, so callers get
-                // that text as the path.
-                return ex.Message;
+                // A failure reaches the caller, so no error text is taken for a path; SaveToOTP
+                // shows it and returns false.
+                throw;
             }
         }
     }

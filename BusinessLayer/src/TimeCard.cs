@@ -190,10 +190,9 @@ namespace BusinessLayer
                     case 1:
                         return NextPayPeriod;
                     case 2: //Bi Weekly Pay Period on Odd weeks
-                        // The week numbers from the current culture calendar are compared, and an
-                        // odd gap moves the end date forward one week. The gap is only taken
-                        // within each year, so this can shift across a year boundary.
-                        NumOfWeeks = Math.Abs(WeekOfYear(NextPayPeriod) - WeekOfYear(DateTime.Parse(r["fldpayrollenddate"].ToString())));
+                        // The weeks between the anchor end date and this end date are counted,
+                        // and an odd gap moves the end date forward one week.
+                        NumOfWeeks = Math.Abs((NextPayPeriod.Date - DateTime.Parse(r["fldpayrollenddate"].ToString()).Date).Days) / 7;
                         if (NumOfWeeks % 2 == 1)
                         {
                             return NextPayPeriod.AddDays(7);
@@ -203,16 +202,17 @@ namespace BusinessLayer
                             return NextPayPeriod;
                         }
                     case 3:
-                        // Despite its name, NumOfWeeks holds a month difference here, used to move
-                        // the anchor end date by whole months.
-                        NumOfWeeks = TimeCardDate.Month - DateTime.Parse(r["fldpayrollenddate"].ToString()).Month;
+                        // Despite its name, NumOfWeeks holds a month difference here, years
+                        // included, used to move the anchor end date by whole months. A card after
+                        // that month's end day belongs to the next month's period.
+                        NumOfWeeks = (TimeCardDate.Year - DateTime.Parse(r["fldpayrollenddate"].ToString()).Year) * 12 + TimeCardDate.Month - DateTime.Parse(r["fldpayrollenddate"].ToString()).Month;
                         if (DateTime.Parse(r["fldPayRollEndDate"].ToString()).Day >= TimeCardDate.Day)
                         {
                             return DateTime.Parse(r["fldPayRollEndDate"].ToString()).AddMonths(NumOfWeeks);
                         }
                         else
                         {
-                            return DateTime.Parse(r["fldPayRollEndDate"].ToString());
+                            return DateTime.Parse(r["fldPayRollEndDate"].ToString()).AddMonths(NumOfWeeks + 1);
                         }
                     case 4: DateTime NextMonthPayDay, CurrMonthPayDay;
                         // Case 4 is semi-monthly: days from the first start up to before the

@@ -40,6 +40,8 @@ namespace BusinessLayer.Tests
             Assert.Equal("R\\C\\P\\f", doc.filePath);
             Db.Run("UPDATE tblMyCompanyInfo SET fldDocumentManageFoldersSelection = 1");
             Assert.Equal("R\\C\\f", doc.filePath);
+            Db.Run("UPDATE tblMyCompanyInfo SET fldDocumentManageFoldersSelection = NULL");
+            Assert.Throws<FormatException>(() => doc.filePath);
         }
     }
 
@@ -98,6 +100,9 @@ namespace BusinessLayer.Tests
         [InlineData(1, 1, null, 0, 0, "2026-03-09", "2026-03-15")] // Sunday end, Monday card
         [InlineData(2, 6, "2026-01-09", 0, 0, "2026-03-04", "2026-03-06")] // bi-weekly, even gap
         [InlineData(2, 6, "2026-01-09", 0, 0, "2026-03-10", "2026-03-20")] // bi-weekly, odd gap
+        [InlineData(2, 6, "2026-12-25", 0, 0, "2027-01-06", "2027-01-08")] // bi-weekly, even gap across a year
+        [InlineData(3, 6, "2026-01-15", 0, 0, "2026-03-20", "2026-04-15")] // monthly, after the end day
+        [InlineData(3, 6, "2025-11-30", 0, 0, "2026-01-10", "2026-01-30")] // monthly, across a year
         [InlineData(4, 6, null, 1, 16, "2026-03-03", "2026-03-15")] // semi-monthly, first half
         [InlineData(4, 6, null, 1, 16, "2026-03-20", "2026-03-31")] // semi-monthly, second half
         public void ThePayPeriodEndFollowsThePayrollSettings(int type, int weekday, string anchor, int first, int second, string date, string expected)

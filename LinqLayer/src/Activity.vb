@@ -158,9 +158,8 @@ Public Class Activity
             Return nz(ActivityTable.fldReminderDate, New Date(2100, 1, 1))
         End Get
         Set(ByVal value As Date)
-            'the column must not allow null values, so set default date of 1/1/2100
-            'if popup is on
-            If PopupOn Then ActivityTable.fldReminderDate = GetReminderDate(EventDate, PopupUnit, PopupValue)
+            ' The date is stored only while the popup is on.
+            If PopupOn Then ActivityTable.fldReminderDate = value
         End Set
     End Property
 
@@ -170,9 +169,8 @@ Public Class Activity
             Return nz(ActivityTable.fldActivityListDate, New Date(2100, 1, 1))
         End Get
         Set(ByVal value As Date)
-            'the column must not allow null values, so set default date of 1/1/2100
-            'if Activity List is on
-            If ActivityListOn = True Then ActivityTable.fldActivityListDate = GetReminderDate(EventDate, ActivityListUnit, ActivityListValue)
+            ' The date is stored only while the activity list is on (any nonzero value).
+            If ActivityListOn <> 0 Then ActivityTable.fldActivityListDate = value
         End Set
     End Property
 
@@ -328,8 +326,8 @@ Public Class Activity
     End Property
 
     ''' <summary>
-    ''' This is an Integer but is compared to True in the ActivityListDate setter. VB converts True
-    ''' to -1 there, so only -1 counts as on, and 1 does not.
+    ''' This is an Integer: True is stored as -1, and the ActivityListDate setter counts any nonzero
+    ''' value as on.
     ''' </summary>
     Private _ActivityListOn As Integer
     Public Property ActivityListOn() As Integer

@@ -196,10 +196,11 @@ Public Class InvoiceManager
 
     ''' <summary>
     ''' This only queues the delete on this manager's data context. The row leaves the database at
-    ''' the next SubmitChanges, which happens in Save.
+    ''' the next SubmitChanges, which happens in Save. An invoice never saved (InvoiceID 0) has no
+    ''' row and only leaves the list.
     ''' </summary>
     Public Sub Delete(ByVal Inv As Invoice)
-        db.tblInvoices.DeleteOnSubmit(Inv.InvoiceTable)
+        If Inv.InvoiceID <> 0 Then db.tblInvoices.DeleteOnSubmit(Inv.InvoiceTable)
         Me.Remove(Inv)
     End Sub
 
@@ -242,7 +243,7 @@ Public Class InvoiceManager
 
     ''' <summary>
     ''' This throws when no contact matches ContactID, and the lookup manager is disposed only after
-    ''' the check passes.
+    ''' the check passes. The new invoice takes the given options and joins the list for Save.
     ''' </summary>
     Public Sub CreateNewInvoice(ByVal ContactID As Integer, ByVal ToBePrinted As Boolean, Optional ByVal ProjectID As Integer = 0, Optional ByVal InitialStatus As InvoiceStatus = InvoiceStatus.In_Process, Optional ByVal InvoiceAmount As Double = 0, Optional ByVal InvoiceTypeID As InvoiceType = InvoiceType.Summary_Invoice, Optional ByVal LevelOfDetail As InvoiceDetailLevel = InvoiceDetailLevel.Summary_Detail)
         Dim bContacts As New ContactManager(ContactID, ContactManager.ID_Type.ContactID, -1)
@@ -252,7 +253,14 @@ Public Class InvoiceManager
         bContacts.Dispose()
         bContacts = Nothing
         Dim newInvoice As New Invoice(ContactID)
-
+        newInvoice.ToBePrinted = ToBePrinted
+        newInvoice.ProjectID = ProjectID
+        newInvoice.InvoiceStatus = InitialStatus
+        newInvoice.Amount = InvoiceAmount
+        newInvoice.LevelOfDetail = LevelOfDetail
+        newInvoice.InvoiceTypeOld = InvoiceTypeID
+        newInvoice.InvoiceTypeNew = InvoiceTypeID
+        Me.Add(newInvoice)
     End Sub
 
 
@@ -270,6 +278,7 @@ Public Class InvoiceManager
     Public Sub CreateNewInvoice(ByVal ContactID As Integer, tcManager As TimeCardManager)
         Dim NewInvoice As New Invoice(ContactID)
         NewInvoice.InvoiceTimeCards = tcManager
+        Me.Add(NewInvoice)
     End Sub
 
 

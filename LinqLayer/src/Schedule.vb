@@ -982,13 +982,12 @@ Public Class Schedule
 #End Region
 #Region "Methods"
     ''' <summary>
-    ''' Returns the alternate contacts of the first entry ContactManager finds. When ContactID is 0,
+    ''' Returns the alternate contacts of the schedule's contact. When ContactID is 0,
     ''' or nothing is found, it returns a new empty list, not Nothing.
     ''' </summary>
     Public Function GetAltContactList() As List(Of AltContact)
         If Utility.nz(Me.ContactID, 0) = 0 Then Return New List(Of AltContact)
-        ' Past the guard above, ContactID is non-zero, so the first argument is always True.
-        Dim CM As New ContactManager(Me.ContactID <> 0, 0)
+        Dim CM As New ContactManager(Me.ContactID, ContactManager.ID_Type.ContactID, -1)
         ' Only entry 0 is used. Any further entries are ignored.
         If CM.Count > 0 Then
             Return CM(0).AltContacts

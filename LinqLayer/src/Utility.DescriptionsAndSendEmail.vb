@@ -316,6 +316,7 @@ Partial Module Utility
             ' The bitmap is passed to WPF as PNG bytes in memory. Any failure gives Nothing
             ' instead of an exception.
             Image.Save(mem, ImageFormat.Png)
+            mem.Position = 0
             hold.BeginInit()
             hold.StreamSource = mem
             hold.EndInit()

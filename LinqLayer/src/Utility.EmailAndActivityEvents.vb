@@ -199,10 +199,9 @@ Partial Module Utility
 
             Try
                 Dim mm As New Net.Mail.MailMessage(MailFrom, SendTo, Subject, Body)
-                ' Each semicolon-separated entry is added as-is. An empty entry, such as one from
-                ' a trailing semicolon, makes Add throw, and the method returns False without
-                ' sending.
-                For Each s As String In BCC.Split(";"c)
+                ' Each semicolon-separated entry is added as-is. Empty entries, such as an empty
+                ' BCC or a trailing semicolon, are skipped.
+                For Each s As String In BCC.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
                     mm.Bcc.Add(s)
                 Next
                 Smtp.Send(mm)

@@ -41,6 +41,7 @@ Partial Public Class WPFActivityList
         End Get
         Set(ByVal value As Integer)
             _EmployeeID = value
+            Me.cboEmployee.SelectedItem = Me.cboEmployee.Items.Cast(Of ComboBoxItem)().FirstOrDefault(Function(i) i.Name = "E" & value)
             RaiseEvent FilterChanged()
         End Set
     End Property

@@ -25,6 +25,12 @@ Public Class InvoiceTests
             Assert.False(im.Single().PrintAging)
             Assert.Equal(contactID, im.GetBillToContactID(contactID))
         End Using
+        Using im As New InvoiceManager(contactID)
+            im.CreateNewInvoice(contactID, True, InvoiceAmount:=250)
+            Assert.Equal(250, im.Last().Amount)
+            im.Delete(im.Last())
+            Assert.Single(im)
+        End Using
     End Sub
 
     <Fact>
@@ -52,6 +58,8 @@ Public Class InvoiceTests
             Assert.True(Utility.SendEmail("client@example.com", "Statement", "Your statement is attached."))
             Assert.Equal(1, server.ReceivedEmailCount)
             Assert.Equal("Statement", server.ReceivedEmail(0).Headers("Subject"))
+            Assert.True(Utility.SendEmail("client@example.com", "", "Statement", "No copies."))
+            Assert.Equal(2, server.ReceivedEmailCount)
         Finally
             server.Stop()
         End Try

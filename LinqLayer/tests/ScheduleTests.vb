@@ -72,20 +72,19 @@ Public Class ScheduleTests
     End Sub
 
     <Fact>
-    Public Sub TheReminderAndListDatesCountTheirUnitsBackFromTheEvent()
+    Public Sub TheReminderCountsItsUnitsBackFromTheEventAndAssignedDatesAreKept()
         Using am As New ActivityManager()
             Dim a As Activity = am.Create()
             a.EventDate = New Date(2026, 3, 31, 10, 0, 0)
             a.PopupOn = True
             a.PopupUnit = 3
             a.PopupValue = 2
-            a.ActivityListOn = True
-            a.ActivityListUnit = 3
-            a.ActivityListValue = 2
-            a.ReminderDate = Date.Now
-            a.ActivityListDate = Date.Now
             Assert.Equal(New Date(2026, 3, 29, 10, 0, 0), a.ReminderDate)
-            Assert.Equal(New Date(2026, 3, 29, 10, 0, 0), a.ActivityListDate)
+            a.ReminderDate = New Date(2026, 3, 30, 9, 45, 0)
+            a.ActivityListOn = 1
+            a.ActivityListDate = New Date(2026, 3, 28)
+            Assert.Equal(New Date(2026, 3, 30, 9, 45, 0), a.ReminderDate)
+            Assert.Equal(New Date(2026, 3, 28), a.ActivityListDate)
         End Using
     End Sub
 
@@ -100,6 +99,17 @@ Public Class ScheduleTests
     End Sub
 
     <Fact>
+    Public Sub AnAppointmentListsItsOwnContactsAlternates()
+        Dim contactID As Integer = NewContactID()
+        Db.Run("INSERT INTO tblAltContacts (fldContactID, fldFirstName) VALUES (@c, 'Alternate')", "@c", contactID)
+        Using sm As New ScheduleManager(1, contactID)
+            Dim s As Schedule = sm.AddNew()
+            s.ContactID = contactID
+            Assert.Equal("Alternate", s.GetAltContactList().Single().FirstName)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CallsAndToDosAreSavedOnTheActivityListAndDeleted()
         Dim contactID As Integer = NewContactID()
         Using cm As New CallsManager(contactID)
@@ -109,11 +119,12 @@ Public Class ScheduleTests
             c.CallDate = Date.Today
             c.Subject = "Call back about invoice"
             c.Popup = True
-            c.ReminderDateTime = Date.Now
+            c.ReminderDateTime = Date.Today.AddHours(9)
             cm.Save(c)
             Assert.NotEqual(0, c.CallID)
             Dim eventID As Integer = Utility.GetEventID(c.CallID, 1, 1)
             Assert.NotEqual(0, eventID)
+            Assert.Equal(Date.Today.AddHours(9), Db.Run("SELECT fldReminderDate FROM tblCurrentEvents WHERE fldEventID = @e", "@e", eventID))
             c.Completed = True
             cm.Save(c)
             Assert.Equal(True, Db.Run("SELECT fldDone FROM tblCurrentEvents WHERE fldEventID = @e", "@e", eventID))

@@ -14,6 +14,9 @@ Module Dialogs
         timer.Start()
     End Sub
 
+    ''' <summary>The title of each message box that Answer has clicked, in order.</summary>
+    Public ReadOnly Answered As New List(Of String)
+
     ''' <summary>Clicks these buttons (such as "OK" or "Yes"), one on each message box that comes up.</summary>
     Public Sub Answer(ByVal ParamArray buttons() As String)
         Dim answered As New List(Of Form)
@@ -23,6 +26,7 @@ Module Dialogs
                                    Dim target = box?.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = buttons(answered.Count))
                                    If target Is Nothing Then Return
                                    answered.Add(box)
+                                   Dialogs.Answered.Add(box.Text)
                                    If answered.Count = buttons.Length Then timer.Stop()
                                    target.PerformClick()
                                End Sub

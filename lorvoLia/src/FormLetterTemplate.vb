@@ -130,9 +130,11 @@ Public Class FormLetterTemplate
           ' The PNG bytes now live in the memory stream, so the drawn bitmap is no longer needed.
           img.Dispose()
 
+          LetterheadStream.Position = 0
           Return Bitmap.FromStream(LetterheadStream)
         End If
       Else
+        LetterheadStream.Position = 0
         Return Bitmap.FromStream(LetterheadStream)
       End If
     End Get

@@ -17,10 +17,11 @@ Public Class HomeEditorForm
     Private Sub HomeEditorForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' When the editor is the app's own window, closing it closes and disposes every other open
-        ' form and then ends the process with End. No later form events run after that.
+        ' form and then ends the process with End. No later form events run after that. The loop
+        ' walks a copy of OpenForms, because each Close takes a form out of it.
         ' Timer1_Tick clears this flag when a print screen is opened from the command line.
         If Utility.CloseOnEditorOnly = True Then
-            For Each frm As Form In My.Application.OpenForms
+            For Each frm As Form In My.Application.OpenForms.Cast(Of Form)().ToList()
                 If Not (frm.IsDisposed) Then
                     If frm.Name <> Me.Name Then
                         frm.Close()

@@ -198,7 +198,9 @@ Public Class PrintAppointmentFormLetters
                 End If
             Next
         Catch ex As Exception
-
+            Utility.HideProgress()
+            MsgBox(ex.Message)
+            Exit Sub
         End Try
         Utility.HideProgress()
         MsgBox("Emailing of Form Letters has Completed", MsgBoxStyle.Information, "Emailing Complete")

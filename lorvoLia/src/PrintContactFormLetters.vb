@@ -456,7 +456,7 @@ Public Class PrintContactFormLetters
         Else
             Try
                 ' If Outlook cannot be created, CreateObject throws rather than returning Nothing.
-                ' The empty Catch below swallows it, and the completion message still shows.
+                ' The Catch below shows the error instead of the completion message.
                 Dim olApp As Object = CreateObject("Outlook.Application")
                 If olApp Is Nothing Then
                     MsgBox("You must have Microsoft Outlook 2003 or newer installed in order to email form letters.", MsgBoxStyle.Information, "No Outlook Detected")
@@ -510,9 +510,10 @@ Public Class PrintContactFormLetters
                 Next
 
             Catch ex As Exception
-
+                Utility.HideProgress()
+                MsgBox(ex.Message)
+                Exit Sub
             End Try
-            ' Runs whether or not the loop finished, so the progress display is always cleared.
             Utility.HideProgress()
             MsgBox("Emailing of Form Letters has Completed", MsgBoxStyle.Information, "Emailing Complete")
 

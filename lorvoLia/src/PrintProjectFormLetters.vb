@@ -281,7 +281,9 @@ Public Class PrintProjectFormLetters
                 End If
             Next
         Catch ex As Exception
-            ' no outlook
+            Utility.HideProgress()
+            MsgBox(ex.Message)
+            Exit Sub
         End Try
 
         Utility.HideProgress()

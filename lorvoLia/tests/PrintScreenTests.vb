@@ -24,6 +24,14 @@ Public Class PrintScreenTests
         Return CInt(Run("INSERT INTO tblContacts (fldCompanyName, fldPrintAs, fldAddressLine1, fldCity, fldState, fldZipCode, fldCurrent, fldContactTypeID) VALUES (@n, @n, '9 Oak Road', 'Dayton', (SELECT StateID FROM valtblStates WHERE [State\Province] = 'OH'), '45402', 1, 1); SELECT CONVERT(Int, SCOPE_IDENTITY())", "@n", name))
     End Function
 
+    ''' <summary>Emails with the button, accepting the test letter; gives the last message box's title.</summary>
+    Private Shared Function TitleAfterEmailing(ByVal email As Button) As String
+        Dialogs.Answered.Clear()
+        Dialogs.Answer("OK", "Yes", "OK")
+        email.PerformClick()
+        Return Dialogs.Answered.Last()
+    End Function
+
     ''' <summary>The text of the print that the action writes into Prints/.</summary>
     Private Shared Function Printed(ByVal print As Action) As String
         Dim folder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Prints")
@@ -73,6 +81,9 @@ Public Class PrintScreenTests
             Assert.Contains("Dear " & name & ", see you on " & day.ToShortDateString() & ": Bring W-2 forms", text)
             Assert.Contains("Appointment: " & day.ToLongDateString(), text)
             Assert.Contains("Page 1 of 1", text)
+            Run("UPDATE tblContacts SET fldEmailAddress = ' ' WHERE fldContactID = @c", "@c", contactID)
+            screen.optPrintStandard.Checked = True
+            Assert.NotEqual("Emailing Complete", TitleAfterEmailing(screen.cmdEmail))
         End Using
     End Sub
     <Fact>
@@ -88,6 +99,8 @@ Public Class PrintScreenTests
             screen.cboFormLetter.SelectedIndex = screen.cboFormLetter.Items.Cast(Of LinqLayer.FormLetter)().ToList().FindIndex(Function(l) l.Title = title)
             screen.optStandardLetter.Checked = True
             Assert.Contains("Your 2025 return, " & name & ", is due in April.", Printed(Sub() screen.cmdPrint.PerformClick()))
+            Run("UPDATE tblContacts SET fldEmailAddress = ' ' WHERE fldContactID = @c", "@c", contactID)
+            Assert.NotEqual("Emailing Complete", TitleAfterEmailing(screen.cmdEmail))
         End Using
     End Sub
 
@@ -200,6 +213,11 @@ Public Class PrintScreenTests
         Dim sent As String = File.ReadAllText(Directory.GetFiles(outbox).Single(Function(f) Not before.Contains(f)))
         Assert.Contains("client@example.com", sent)
         Assert.Contains("Your documents are ready, " & name & ".", sent)
+        Run("UPDATE tblContacts SET fldEmailAddress = ' ' WHERE fldContactID = @c", "@c", contactID)
+        Using screen As PrintContactFormLetters = ContactScreenOn(title)
+            screen.filterCompanyName.SelectedValue = contactID
+            Assert.NotEqual("Emailing Complete", TitleAfterEmailing(screen.cmdEmail))
+        End Using
     End Sub
 
     <Fact>

@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Windows.Forms;
 using DataAccessLayer;
-using System.Globalization;
 
 namespace BusinessLayer
 {
@@ -278,20 +277,6 @@ namespace BusinessLayer
                 return 0;
             }
         }
-        private int WeekOfYear(DateTime dt)
-        {
-            try
-            {
-                // Weeks use the first-four-day rule starting on Monday under the current UI
-                // culture's calendar.
-                return CultureInfo.CurrentUICulture.Calendar.GetWeekOfYear(dt, CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday);
-            }
-            catch (Exception ex)
-            {
-                MessageBox.Show(ex.Message + " weekofyear");
-                return 0;
-            }
-        }       
         #endregion
     }
 }

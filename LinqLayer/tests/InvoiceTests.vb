@@ -30,6 +30,9 @@ Public Class InvoiceTests
             Assert.Equal(250, im.Last().Amount)
             im.Delete(im.Last())
             Assert.Single(im)
+            Dim cards As New TimeCardManager(contactID, TimeCardManager.InvoicedType.Not_Invoiced)
+            im.CreateNewInvoice(contactID, cards)
+            Assert.Same(cards, im.Last().InvoiceTimeCards)
         End Using
     End Sub
 

@@ -813,8 +813,7 @@ Public Class FormLetterTemplate
               End If
             End Using
           End If
-        Case 31 ' Prof Type
-        Case 33 ' Contact Type
+        Case 31, 33 ' Prof Type, Contact Type
           If newtext.Contains(field.Key) Then
             ' If no contact type matches, the key is left in the text.
             Using ctm As New LinqLayer.ContactTypeManager

@@ -572,9 +572,8 @@ Public Class FormLetterTemplate2
                             End If
                         Next
                     End Using
-                Case 31
+                Case 31, 33
                     '[Contact Status] - Current Contact Status (e.g. Open, Closed, Prospect)    
-                Case 33
                     '[Org Apps] - User Selected Appplications Assigned to Contact    
                     Using cm As New LinqLayer.ContactTypeManager
                         For Each [cType] As LinqLayer.ContactType In cm

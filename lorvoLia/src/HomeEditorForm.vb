@@ -672,12 +672,7 @@ Public Class HomeEditorForm
                         Next
                     End Using
 
-                ' VB Case blocks do not fall through, so ProgramStatus and ClientCategory match
-                ' here and their tokens are left unchanged; only ClientCategoryDescription runs
-                ' the lookup below.
-                Case LinqLayer.MergeField.MergeFieldName.ProgramStatus
-                Case LinqLayer.MergeField.MergeFieldName.ClientCategory
-                Case LinqLayer.MergeField.MergeFieldName.ClientCategoryDescription
+                Case LinqLayer.MergeField.MergeFieldName.ProgramStatus, LinqLayer.MergeField.MergeFieldName.ClientCategory, LinqLayer.MergeField.MergeFieldName.ClientCategoryDescription
                     Using ContactTypeManager As New LinqLayer.ContactTypeManager
                         For Each ContactType As LinqLayer.ContactType In ContactTypeManager
                             If ContactType.ContactTypeID = Person.ContactTypeID Then

@@ -48,14 +48,15 @@ Public Class PrintScreenTests
         Dim name As String = "Acme " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim contactID As Integer = NewContact(name)
         Dim title As String = "Welcome " & Guid.NewGuid().ToString("N").Substring(0, 8)
-        NewLetter(2, title, "Thank you, <<CompanyName>>.")
+        NewLetter(2, title, "Thank you, <<CompanyName>> (<<ProfessionType>>).")
+        Run("INSERT INTO valTblContactTypes (fldContactType) VALUES ('Tax client'); UPDATE tblContacts SET fldContactTypeID = SCOPE_IDENTITY() WHERE fldContactID = @c", "@c", contactID)
         Using screen As New PrintContactFormLetters()
             screen.Show()
             screen.filterCompanyName.SelectedValue = contactID
             screen.cboFormLetter.SelectedIndex = screen.cboFormLetter.Items.Cast(Of LinqLayer.FormLetter)().ToList().FindIndex(Function(l) l.Title = title)
             screen.optPrintStandard.Checked = True
             Dim text As String = Printed(Sub() screen.cmdPrint.PerformClick())
-            Assert.Contains("Thank you, " & name & ".", text)
+            Assert.Contains("Thank you, " & name & " (Tax client).", text)
             Assert.Equal(2, text.Split({"Dayton, OH 45402"}, StringSplitOptions.None).Length) ' the address once, from Print Address Section
             Assert.Contains("My Company", text)
             screen.optPrint5160.Checked = True
